@@ -1,0 +1,55 @@
+Imports System.Web
+
+
+Namespace Api
+''' <summary>
+''' Builds request URLs for user lookups and shows. Each call goes through ApiClient.FetchAuthorized
+''' with the caller's credentials and an empty last argument.
+''' </summary>
+Friend Class LookupRequests
+
+    'Start: GET Calls
+    Friend Shared Function BuildLookupResponse(ByVal OAuthCred As TLiB.IOAuthCredentials, ByVal search_calls As String, ByVal type As TLiB.LookupType) As TwitterResponse
+        Try
+            Dim get_call = ""
+            ' A LookupType other than the two listed leaves get_call empty, and it is still passed
+            ' to FetchAuthorized.
+            Select Case type
+                Case TLiB.LookupType.ScreenNames
+                    ' search_calls fills {0} of the packed format string. Screen-name lookups
+                    ' share suffix 5167 with ShowUser(screen_name). Id lookups share 5040 with
+                    ' ShowUser(user_id).
+                    get_call = String.Format(ApiClient.SentDirectMessages.Url + StringTable.ReadPackedString(5167), search_calls)
+                Case TLiB.LookupType.UserIds
+                    get_call = String.Format(ApiClient.SentDirectMessages.Url + StringTable.ReadPackedString(5040), search_calls)
+            End Select
+
+            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.SentDirectMessages.HttpMethod, OAuthCred, "")
+            Return result
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+    Friend Shared Function ShowUser(ByVal OAuthCred As TLiB.IOAuthCredentials, ByVal screen_name As String) As TwitterResponse
+        Try
+            Dim get_call = String.Format(ApiClient.CreateFavorite.Url + StringTable.ReadPackedString(5167), screen_name)
+            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.CreateFavorite.HttpMethod, OAuthCred, "")
+            Return result
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+    Friend Shared Function ShowUser(ByVal OAuthCred As TLiB.IOAuthCredentials, ByVal user_id As Long) As TwitterResponse
+        Try
+            Dim get_call = String.Format(ApiClient.CreateFavorite.Url + StringTable.ReadPackedString(5040), user_id)
+            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.CreateFavorite.HttpMethod, OAuthCred, "")
+            Return result
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+End Class
+End Namespace

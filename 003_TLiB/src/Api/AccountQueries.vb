@@ -1,0 +1,21 @@
+Imports TLiB
+
+Namespace Api
+Friend Class AccountQueries
+
+    ''' <summary>
+    ''' Sent through Fetch with no OAuth credentials, to the base endpoint Url as is.
+    ''' </summary>
+    Friend Shared Function GetCurrentAccount(ByVal cred As IOAuthCredentials) As TwitterResponse
+        Try
+            Dim response As TwitterResponse
+            Dim url As String = ApiClient.BaseEndpoints.Url
+            response = ApiClient.Fetch(url)
+            Return response
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+End Class
+End Namespace

@@ -1,0 +1,136 @@
+Imports TLiB
+
+Namespace Api
+''' <summary>
+''' Shared helpers for follower and friend queries. Each joins an endpoint Url with a format suffix,
+''' then sends it with that endpoint's HttpMethod, the caller's credentials and an empty body.
+''' </summary>
+Friend Class CursoredUserQueries
+
+    ''' <summary>
+    ''' The Long and String overloads are chosen by argument type, so an ID held in a String goes to
+    ''' the screen-name version.
+    ''' </summary>
+    Friend Shared Function GetFollowerIds(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal cursor As String = "-1") As TwitterResponse
+        Try
+            Dim response As TwitterResponse
+            ' The suffix takes the ID as {0} and the cursor as {1}. The cursor, "-1" by default,
+            ' is inserted unchanged.
+            Dim url As String = String.Format(ApiClient.FollowerEndpoints.Url & StringTable.ReadPackedString(4889), userId, cursor)
+            response = ApiClient.FetchAuthorized(url, ApiClient.FollowerEndpoints.HttpMethod, cred, "")
+            Return response
+        Catch ex As Exception
+            ' Any failure while building or fetching reaches the caller, and no response is
+            ' returned.
+            Throw ex
+        End Try
+    End Function
+
+    Friend Shared Function GetFollowerIds(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal cursor As String = "-1") As TwitterResponse
+        Try
+            Dim response As TwitterResponse
+            Dim url As String = String.Format(ApiClient.FollowerEndpoints.Url & StringTable.ReadPackedString(4936), screenName, cursor)
+            response = ApiClient.FetchAuthorized(url, ApiClient.FollowerEndpoints.HttpMethod, cred, "")
+            Return response
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+    Friend Shared Function GetFriendIds(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal cursor As String = "-1") As TwitterResponse
+        Try
+            Dim response As TwitterResponse
+            Dim url As String = String.Format(ApiClient.ScreenNameFollowerEndpoints.Url & StringTable.ReadPackedString(4889), userId, cursor)
+            response = ApiClient.FetchAuthorized(url, ApiClient.ScreenNameFollowerEndpoints.HttpMethod, cred, "")
+            Return response
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+    Friend Shared Function GetFriendIds(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal cursor As String = "-1") As TwitterResponse
+        Try
+            Dim response As TwitterResponse
+            Dim url As String = String.Format(ApiClient.ScreenNameFollowerEndpoints.Url & StringTable.ReadPackedString(4936), screenName, cursor)
+            response = ApiClient.FetchAuthorized(url, ApiClient.ScreenNameFollowerEndpoints.HttpMethod, cred, "")
+            Return response
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+    Friend Shared Function GetFollowers(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal skipStatus As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
+        Try
+            Dim response As TwitterResponse
+            Dim url As String
+            ' skipStatus picks between two suffixes that each take only the ID.
+            If skipStatus Then
+                url = String.Format(ApiClient.FriendEndpoints.Url & StringTable.ReadPackedString(4991), userId)
+            Else
+                url = String.Format(ApiClient.FriendEndpoints.Url & StringTable.ReadPackedString(5040), userId)
+            End If
+            If includeEntities Then
+                ' The entities suffix is added after the status choice, so when present it always
+                ' ends the address.
+                url = String.Format(url & StringTable.ReadPackedString(5065))
+            End If
+            response = ApiClient.FetchAuthorized(url, ApiClient.FriendEndpoints.HttpMethod, cred, "")
+            Return response
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+    Friend Shared Function GetFollowers(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal skipStatus As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
+        Try
+            Dim response As TwitterResponse
+            Dim url As String
+            If skipStatus Then
+                url = String.Format(ApiClient.FriendEndpoints.Url & StringTable.ReadPackedString(5110), screenName)
+            Else
+                url = String.Format(ApiClient.FriendEndpoints.Url & StringTable.ReadPackedString(5167), screenName)
+            End If
+            If includeEntities Then
+                ' This Format call has no arguments but still parses the whole string, so a brace
+                ' in screenName, already inserted above, throws FormatException.
+                url = String.Format(url & StringTable.ReadPackedString(5065))
+            End If
+            response = ApiClient.FetchAuthorized(url, ApiClient.FriendEndpoints.HttpMethod, cred, "")
+            Return response
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+    Friend Shared Function GetFriends(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
+        Try
+            Dim response As TwitterResponse
+            ' This uses the same suffix as the follower query without skipStatus. This overload
+            ' has no skipStatus option.
+            Dim url As String = String.Format(ApiClient.FriendIdEndpoints.Url & StringTable.ReadPackedString(5040), userId)
+            If includeEntities Then
+                url = String.Format(url & StringTable.ReadPackedString(5065))
+            End If
+            response = ApiClient.FetchAuthorized(url, ApiClient.FriendIdEndpoints.HttpMethod, cred, "")
+            Return response
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+    Friend Shared Function GetFriends(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal skipStatus As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
+        Try
+            Dim response As TwitterResponse
+            Dim url As String = String.Format(ApiClient.FriendIdEndpoints.Url & StringTable.ReadPackedString(5167), screenName)
+            If includeEntities Then
+                url = String.Format(url & StringTable.ReadPackedString(5065))
+            End If
+            response = ApiClient.FetchAuthorized(url, ApiClient.FriendIdEndpoints.HttpMethod, cred, "")
+            Return response
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Function
+
+End Class
+End Namespace

@@ -1,0 +1,12 @@
+using System.Windows.Controls;
+
+namespace Raltalio.View
+{
+    public partial class AboutView : UserControl
+    {
+        public AboutView()
+        {
+            InitializeComponent();
+        }
+    }
+}
