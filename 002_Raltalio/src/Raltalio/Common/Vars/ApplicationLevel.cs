@@ -38,6 +38,9 @@ namespace Raltalio.Common.Vars
         //appupdate url
         public static string app_update_url = StringResources.GetString(1137);
 
+        //error report user label (offset assumed: the entry after app_update_url's)
+        public static string PlaceHolderReporterUser = StringResources.GetString(1174);
+
         /// <summary>
         /// Both branches put the MD5 of consumer_key between the same two table strings and differ
         /// only in the leading string; User and any undefined DBType value take the default branch.
