@@ -330,8 +330,8 @@ Friend Class TwitterOAuthClient
                 End If
             End If
             ' Seconds until reset
-            If oWebResponse.Headers.Item(StringTable.ReadPackedString(2639)) IsNot Nothing Then
-                If oWebResponse.Headers.Item(StringTable.ReadPackedString(2639)) > 0 Then
+            If oWebResponse.Headers.Item(StringTable.ReadPackedString(2682)) IsNot Nothing Then
+                If oWebResponse.Headers.Item(StringTable.ReadPackedString(2682)) > 0 Then
                     oRate.ResetTimeSeconds = CInt(oWebResponse.Headers.Item(StringTable.ReadPackedString(2682)))
                     ' This is "Epoch" time (seconds since midnight Jan 1st, 1970
                     Dim dtNow As Date = DateTime.UtcNow

@@ -307,9 +307,7 @@ Public Class TwitterUserCalls
     Public Function UnFollow(ByVal user_id As Long, _
                              Optional ByVal notification As Boolean = False, _
                              Optional ByVal include_entities As Boolean = False) As TwitterUser
-        ' CStr turns the id into its decimal text, so 12345 becomes "12345". This overload
-        ' therefore reaches the same string-taking GetFriends as UnFollow(screen_name).
-        Dim res As TwitterResponse = CursoredUserQueries.GetFriends(vc, CStr(user_id), notification, include_entities)
+        Dim res As TwitterResponse = CursoredUserQueries.GetFriends(vc, user_id, include_entities)
         Dim user As TwitterUser = New TwitterUser()
         If res IsNot Nothing Then
             user = ResponseParser.ParseUser(res.RawData)
