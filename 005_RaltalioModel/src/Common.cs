@@ -1,4 +1,4 @@
-namespace Raltalio.Model
+namespace Raltalio.Model.Common
 {
     using System;
     using System.Windows;
@@ -11,12 +11,10 @@ namespace Raltalio.Model
 
 
     //------------------------------------------------------------------------
-    // class Common.
+    // namespace Common.
     //
     // Common setting.
     //------------------------------------------------------------------------
-    public class Common
-    {
         public struct SyncProgressStatus
         {
             public SyncCallStatus GetFollowers;
@@ -104,12 +102,14 @@ namespace Raltalio.Model
             }
         }
 
+    public static class Utilities
+    {
         /// <summary>
         /// Both lists are changed in place: every mutual ID is removed from followersid and
         /// followingsid, so callers see only the one-sided IDs afterwards. Output order is mutual,
         /// then following only, then followers only.
         /// </summary>
-        internal static List<SnappedId> SnapId(List<long> followingsid, List<long> followersid)
+        internal static List<SnappedId> SnapList(List<long> followingsid, List<long> followersid)
         {
             // Iterate over a copy because followingsid is modified inside the loop, and removing
             // from a list while enumerating it throws.
@@ -126,10 +126,8 @@ namespace Raltalio.Model
                 if (followersid.Contains(nid))//相互フォロんと
                 {
                     sidlist.Add(new Common.SnappedId(nid, true, true));
-                    // List.Remove drops only the first match, so an ID duplicated in followersid
-                    // stays behind and is also reported as followers only.
-                    bool result = followersid.Remove(nid);//相互フォロんとは他の項目には用無しなので、全て削除
-                    followingsid.Remove(nid);//新ﾌｫﾛｰのﾘｽﾄから削除(相互の為)
+                    followersid.RemoveAll(id => id == nid);//相互フォロんとは他の項目には用無しなので、全て削除
+                    followingsid.RemoveAll(id => id == nid);//新ﾌｫﾛｰのﾘｽﾄから削除(相互の為)
                 }
             }
 

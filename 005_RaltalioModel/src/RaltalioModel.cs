@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.ServiceModel;
-using Common;
+using Raltalio.Model.Common;
 
 
 namespace Raltalio.Model

@@ -128,7 +128,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.CreatedAtField.Equals(value) != true)) {
                     this.CreatedAtField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1307));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1307));
                 }
             }
         }
@@ -141,7 +141,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((object.ReferenceEquals(this.DescriptionField, value) != true)) {
                     this.DescriptionField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1326));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1326));
                 }
             }
         }
@@ -154,7 +154,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.FavoritesCountField.Equals(value) != true)) {
                     this.FavoritesCountField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1349));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1349));
                 }
             }
         }
@@ -167,7 +167,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.FollowersCountField.Equals(value) != true)) {
                     this.FollowersCountField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1378));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1378));
                 }
             }
         }
@@ -180,7 +180,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.FriendsCountField.Equals(value) != true)) {
                     this.FriendsCountField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1407));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1407));
                 }
             }
         }
@@ -193,7 +193,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.IDField.Equals(value) != true)) {
                     this.IDField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1432));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1432));
                 }
             }
         }
@@ -206,7 +206,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.IsFollowRequestSentField.Equals(value) != true)) {
                     this.IsFollowRequestSentField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1437));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1437));
                 }
             }
         }
@@ -219,7 +219,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.IsFollowingField.Equals(value) != true)) {
                     this.IsFollowingField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1476));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1476));
                 }
             }
         }
@@ -232,7 +232,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.IsGeoEnabledField.Equals(value) != true)) {
                     this.IsGeoEnabledField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1499));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1499));
                 }
             }
         }
@@ -245,7 +245,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.IsProtectedField.Equals(value) != true)) {
                     this.IsProtectedField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1524));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1524));
                 }
             }
         }
@@ -258,7 +258,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.IsVerifiedField.Equals(value) != true)) {
                     this.IsVerifiedField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1547));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1547));
                 }
             }
         }
@@ -271,7 +271,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((object.ReferenceEquals(this.LanguageField, value) != true)) {
                     this.LanguageField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1568));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1568));
                 }
             }
         }
@@ -284,7 +284,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ListedCountField.Equals(value) != true)) {
                     this.ListedCountField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1585));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1585));
                 }
             }
         }
@@ -297,7 +297,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((object.ReferenceEquals(this.LocationField, value) != true)) {
                     this.LocationField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1608));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1608));
                 }
             }
         }
@@ -310,7 +310,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((object.ReferenceEquals(this.NameField, value) != true)) {
                     this.NameField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1625));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1625));
                 }
             }
         }
@@ -323,7 +323,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.NotificationsField.Equals(value) != true)) {
                     this.NotificationsField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1634));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1634));
                 }
             }
         }
@@ -336,7 +336,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ProfileBackgroundColorField.Equals(value) != true)) {
                     this.ProfileBackgroundColorField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1661));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1661));
                 }
             }
         }
@@ -349,7 +349,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((object.ReferenceEquals(this.ProfileBackgroundImageUrlField, value) != true)) {
                     this.ProfileBackgroundImageUrlField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1706));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1706));
                 }
             }
         }
@@ -362,7 +362,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ProfileBackgroundTileField.Equals(value) != true)) {
                     this.ProfileBackgroundTileField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1757));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1757));
                 }
             }
         }
@@ -375,7 +375,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((object.ReferenceEquals(this.ProfileImageUrlField, value) != true)) {
                     this.ProfileImageUrlField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1800));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1800));
                 }
             }
         }
@@ -388,7 +388,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ProfileLinkColorField.Equals(value) != true)) {
                     this.ProfileLinkColorField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1831));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1831));
                 }
             }
         }
@@ -401,7 +401,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ProfileSidebarBorderColorField.Equals(value) != true)) {
                     this.ProfileSidebarBorderColorField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1864));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1864));
                 }
             }
         }
@@ -414,7 +414,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ProfileSidebarFillColorField.Equals(value) != true)) {
                     this.ProfileSidebarFillColorField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1915));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1915));
                 }
             }
         }
@@ -427,7 +427,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ProfileTextColorField.Equals(value) != true)) {
                     this.ProfileTextColorField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1962));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1962));
                 }
             }
         }
@@ -440,7 +440,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ProfileUseBackgroundImageField.Equals(value) != true)) {
                     this.ProfileUseBackgroundImageField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(1995));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(1995));
                 }
             }
         }
@@ -453,7 +453,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((object.ReferenceEquals(this.ScreenNameField, value) != true)) {
                     this.ScreenNameField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2046));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2046));
                 }
             }
         }
@@ -466,7 +466,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((object.ReferenceEquals(this.StatusField, value) != true)) {
                     this.StatusField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2067));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2067));
                 }
             }
         }
@@ -479,7 +479,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.StatusesCountField.Equals(value) != true)) {
                     this.StatusesCountField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2080));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2080));
                 }
             }
         }
@@ -492,7 +492,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((object.ReferenceEquals(this.TimeZoneField, value) != true)) {
                     this.TimeZoneField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2107));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2107));
                 }
             }
         }
@@ -505,7 +505,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.UTCOffsetField.Equals(value) != true)) {
                     this.UTCOffsetField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2124));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2124));
                 }
             }
         }
@@ -518,7 +518,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((object.ReferenceEquals(this.UrlField, value) != true)) {
                     this.UrlField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2143));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2143));
                 }
             }
         }
@@ -606,7 +606,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.AField.Equals(value) != true)) {
                     this.AField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2150));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2150));
                 }
             }
         }
@@ -619,7 +619,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.BField.Equals(value) != true)) {
                     this.BField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2153));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2153));
                 }
             }
         }
@@ -632,7 +632,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.GField.Equals(value) != true)) {
                     this.GField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2156));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2156));
                 }
             }
         }
@@ -645,7 +645,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.RField.Equals(value) != true)) {
                     this.RField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2159));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2159));
                 }
             }
         }
@@ -658,7 +658,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ScAField.Equals(value) != true)) {
                     this.ScAField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2162));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2162));
                 }
             }
         }
@@ -671,7 +671,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ScBField.Equals(value) != true)) {
                     this.ScBField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2169));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2169));
                 }
             }
         }
@@ -684,7 +684,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ScGField.Equals(value) != true)) {
                     this.ScGField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2176));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2176));
                 }
             }
         }
@@ -697,7 +697,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 if ((this.ScRField.Equals(value) != true)) {
                     this.ScRField = value;
-                    this.RaisePropertyChanged(global::A.c31a7b5b908e9e0af9e678c8eb8604966.c4d8704f4d10ec0a49419e1000ff4310d(2183));
+                    this.RaisePropertyChanged(global::Raltalio.Obfuscation.StringTable.Get(2183));
                 }
             }
         }
@@ -729,6 +729,243 @@ namespace Raltalio.Model.RaltalioServiceRef {
             System.ComponentModel.PropertyChangedEventHandler handler = this.propertyChangedField;
             if ((handler != null)) {
                 handler.Invoke(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+    
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]
+    [System.Runtime.Serialization.DataContractAttribute(Name="TwitterStatus", Namespace="http://schemas.datacontract.org/2004/07/RaltalioService.DataContracts")]
+    [System.SerializableAttribute()]
+    public partial class TwitterStatus : object, System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged {
+        
+        [System.NonSerializedAttribute()]
+        private System.Runtime.Serialization.ExtensionDataObject extensionDataField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private System.DateTime CreatedAtField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private long IDField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private string InReplyToScreenNameField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private long InReplyToStatusIdField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private long InReplyToUserIdField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private bool IsFavoritedField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private bool IsRetweetedField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private bool IsTruncatedField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private int RetweetedCountField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private string SourceNameField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private string SourceURLField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private string TextField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private Raltalio.Model.RaltalioServiceRef.TwitterUser UserField;
+        
+        [global::System.ComponentModel.BrowsableAttribute(false)]
+        public System.Runtime.Serialization.ExtensionDataObject ExtensionData {
+            get {
+                return this.extensionDataField;
+            }
+            set {
+                this.extensionDataField = value;
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public System.DateTime CreatedAt {
+            get {
+                return this.CreatedAtField;
+            }
+            set {
+                if ((this.CreatedAtField.Equals(value) != true)) {
+                    this.CreatedAtField = value;
+                    this.RaisePropertyChanged("CreatedAt");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public long ID {
+            get {
+                return this.IDField;
+            }
+            set {
+                if ((this.IDField.Equals(value) != true)) {
+                    this.IDField = value;
+                    this.RaisePropertyChanged("ID");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public string InReplyToScreenName {
+            get {
+                return this.InReplyToScreenNameField;
+            }
+            set {
+                if ((object.ReferenceEquals(this.InReplyToScreenNameField, value) != true)) {
+                    this.InReplyToScreenNameField = value;
+                    this.RaisePropertyChanged("InReplyToScreenName");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public long InReplyToStatusId {
+            get {
+                return this.InReplyToStatusIdField;
+            }
+            set {
+                if ((this.InReplyToStatusIdField.Equals(value) != true)) {
+                    this.InReplyToStatusIdField = value;
+                    this.RaisePropertyChanged("InReplyToStatusId");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public long InReplyToUserId {
+            get {
+                return this.InReplyToUserIdField;
+            }
+            set {
+                if ((this.InReplyToUserIdField.Equals(value) != true)) {
+                    this.InReplyToUserIdField = value;
+                    this.RaisePropertyChanged("InReplyToUserId");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public bool IsFavorited {
+            get {
+                return this.IsFavoritedField;
+            }
+            set {
+                if ((this.IsFavoritedField.Equals(value) != true)) {
+                    this.IsFavoritedField = value;
+                    this.RaisePropertyChanged("IsFavorited");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public bool IsRetweeted {
+            get {
+                return this.IsRetweetedField;
+            }
+            set {
+                if ((this.IsRetweetedField.Equals(value) != true)) {
+                    this.IsRetweetedField = value;
+                    this.RaisePropertyChanged("IsRetweeted");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public bool IsTruncated {
+            get {
+                return this.IsTruncatedField;
+            }
+            set {
+                if ((this.IsTruncatedField.Equals(value) != true)) {
+                    this.IsTruncatedField = value;
+                    this.RaisePropertyChanged("IsTruncated");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public int RetweetedCount {
+            get {
+                return this.RetweetedCountField;
+            }
+            set {
+                if ((this.RetweetedCountField.Equals(value) != true)) {
+                    this.RetweetedCountField = value;
+                    this.RaisePropertyChanged("RetweetedCount");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public string SourceName {
+            get {
+                return this.SourceNameField;
+            }
+            set {
+                if ((object.ReferenceEquals(this.SourceNameField, value) != true)) {
+                    this.SourceNameField = value;
+                    this.RaisePropertyChanged("SourceName");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public string SourceURL {
+            get {
+                return this.SourceURLField;
+            }
+            set {
+                if ((object.ReferenceEquals(this.SourceURLField, value) != true)) {
+                    this.SourceURLField = value;
+                    this.RaisePropertyChanged("SourceURL");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public string Text {
+            get {
+                return this.TextField;
+            }
+            set {
+                if ((object.ReferenceEquals(this.TextField, value) != true)) {
+                    this.TextField = value;
+                    this.RaisePropertyChanged("Text");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public Raltalio.Model.RaltalioServiceRef.TwitterUser User {
+            get {
+                return this.UserField;
+            }
+            set {
+                if ((object.ReferenceEquals(this.UserField, value) != true)) {
+                    this.UserField = value;
+                    this.RaisePropertyChanged("User");
+                }
+            }
+        }
+        
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+        
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
             }
         }
     }

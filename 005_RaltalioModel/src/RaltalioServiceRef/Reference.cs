@@ -328,4 +328,90 @@ namespace Raltalio.Model.RaltalioServiceRef {
             }
         }
     }
+    
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]
+    [System.Runtime.Serialization.DataContractAttribute(Name="ReturnLookupUserId", Namespace="http://schemas.datacontract.org/2004/07/RaltalioService.DataContracts")]
+    [System.SerializableAttribute()]
+    public partial class ReturnLookupUserId : object, System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged {
+        
+        [System.NonSerializedAttribute()]
+        private System.Runtime.Serialization.ExtensionDataObject extensionDataField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private System.Collections.Generic.List<Raltalio.Model.RaltalioServiceRef.TwitterUser> ResultField;
+        
+        [System.Runtime.Serialization.OptionalFieldAttribute()]
+        private Raltalio.Model.RaltalioServiceRef.CommonLookupType TypeField;
+        
+        [global::System.ComponentModel.BrowsableAttribute(false)]
+        public System.Runtime.Serialization.ExtensionDataObject ExtensionData {
+            get {
+                return this.extensionDataField;
+            }
+            set {
+                this.extensionDataField = value;
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public System.Collections.Generic.List<Raltalio.Model.RaltalioServiceRef.TwitterUser> Result {
+            get {
+                return this.ResultField;
+            }
+            set {
+                if ((object.ReferenceEquals(this.ResultField, value) != true)) {
+                    this.ResultField = value;
+                    this.RaisePropertyChanged("Result");
+                }
+            }
+        }
+        
+        [System.Runtime.Serialization.DataMemberAttribute()]
+        public Raltalio.Model.RaltalioServiceRef.CommonLookupType Type {
+            get {
+                return this.TypeField;
+            }
+            set {
+                if ((this.TypeField.Equals(value) != true)) {
+                    this.TypeField = value;
+                    this.RaisePropertyChanged("Type");
+                }
+            }
+        }
+        
+        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
+        
+        protected void RaisePropertyChanged(string propertyName) {
+            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
+            if ((propertyChanged != null)) {
+                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
+            }
+        }
+    }
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]
+    [System.Runtime.Serialization.DataContractAttribute(Name="Common.LookupType", Namespace="http://schemas.datacontract.org/2004/07/RaltalioService.DataContracts")]
+    public enum CommonLookupType : int {
+        
+        [System.Runtime.Serialization.EnumMemberAttribute()]
+        ScreenNames = 0,
+        
+        [System.Runtime.Serialization.EnumMemberAttribute()]
+        UserIds = 1,
+    }
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0")]
+    [System.Runtime.Serialization.DataContractAttribute(Name="Common.DeliveryDevice", Namespace="http://schemas.datacontract.org/2004/07/RaltalioService.DataContracts")]
+    public enum CommonDeliveryDevice : int {
+        
+        [System.Runtime.Serialization.EnumMemberAttribute()]
+        @false = 0,
+        
+        [System.Runtime.Serialization.EnumMemberAttribute()]
+        sms = 1,
+        
+        [System.Runtime.Serialization.EnumMemberAttribute()]
+        none = 2,
+    }
 }

@@ -208,118 +208,6 @@ namespace Raltalio.Model.RaltalioServiceRef {
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel.Design.AppConfigCustomizer", "4.3.1.0")]
     [System.Runtime.Serialization.DataContractAttribute(Namespace="http://schemas.datacontract.org/2004/07/RaltalioServices.Entity")]
     [System.SerializableAttribute()]
-    public partial class OAuthCredentials : object, System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged {
-        
-        [System.NonSerializedAttribute()]
-        private System.Runtime.Serialization.ExtensionDataObject extensionDataField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private string ConsumerKeyField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private string ConsumerSecretField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private string OAuthTokenField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private string OAuthTokenSecretField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private long tUserIdField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private string tUserScreenNameField;
-        
-        [global::System.ComponentModel.BrowsableAttribute(false)]
-        public System.Runtime.Serialization.ExtensionDataObject ExtensionData {
-            get {
-                return this.extensionDataField;
-            }
-            set {
-                this.extensionDataField = value;
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public string ConsumerKey {
-            get {
-                return this.ConsumerKeyField;
-            }
-            set {
-                this.ConsumerKeyField = value;
-                this.RaisePropertyChanged("ConsumerKey");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public string ConsumerSecret {
-            get {
-                return this.ConsumerSecretField;
-            }
-            set {
-                this.ConsumerSecretField = value;
-                this.RaisePropertyChanged("ConsumerSecret");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public string OAuthToken {
-            get {
-                return this.OAuthTokenField;
-            }
-            set {
-                this.OAuthTokenField = value;
-                this.RaisePropertyChanged("OAuthToken");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public string OAuthTokenSecret {
-            get {
-                return this.OAuthTokenSecretField;
-            }
-            set {
-                this.OAuthTokenSecretField = value;
-                this.RaisePropertyChanged("OAuthTokenSecret");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public long tUserId {
-            get {
-                return this.tUserIdField;
-            }
-            set {
-                this.tUserIdField = value;
-                this.RaisePropertyChanged("tUserId");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public string tUserScreenName {
-            get {
-                return this.tUserScreenNameField;
-            }
-            set {
-                this.tUserScreenNameField = value;
-                this.RaisePropertyChanged("tUserScreenName");
-            }
-        }
-        
-        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
-        
-        protected void RaisePropertyChanged(string propertyName) {
-            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
-            if ((propertyChanged != null)) {
-                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
-            }
-        }
-    }
-    
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel.Design.AppConfigCustomizer", "4.3.1.0")]
-    [System.Runtime.Serialization.DataContractAttribute(Namespace="http://schemas.datacontract.org/2004/07/RaltalioServices.Entity")]
-    [System.SerializableAttribute()]
     public partial class OAuthResult : object, System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged {
         
         [System.NonSerializedAttribute()]
@@ -374,7 +262,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
     }
     
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel.Design.AppConfigCustomizer", "4.3.1.0")]
-    [System.Runtime.Serialization.DataContractAttribute(Namespace="http://schemas.datacontract.org/2004/07/RaltalioServices.Entity")]
+    [System.Runtime.Serialization.DataContractAttribute(Namespace="http://schemas.datacontract.org/2004/07/RaltalioService.DataContracts")]
     [System.SerializableAttribute()]
     public partial class TwitterFollowerIds : object, System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged {
         
@@ -429,7 +317,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
     }
     
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel.Design.AppConfigCustomizer", "4.3.1.0")]
-    [System.Runtime.Serialization.DataContractAttribute(Namespace="http://schemas.datacontract.org/2004/07/RaltalioServices.Entity")]
+    [System.Runtime.Serialization.DataContractAttribute(Namespace="http://schemas.datacontract.org/2004/07/RaltalioService.DataContracts")]
     [System.SerializableAttribute()]
     public partial class TwitterFollowingIds : object, System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged {
         
@@ -470,132 +358,6 @@ namespace Raltalio.Model.RaltalioServiceRef {
             set {
                 this.IDSField = value;
                 this.RaisePropertyChanged("IDS");
-            }
-        }
-        
-        public event System.ComponentModel.PropertyChangedEventHandler PropertyChanged;
-        
-        protected void RaisePropertyChanged(string propertyName) {
-            System.ComponentModel.PropertyChangedEventHandler propertyChanged = this.PropertyChanged;
-            if ((propertyChanged != null)) {
-                propertyChanged(this, new System.ComponentModel.PropertyChangedEventArgs(propertyName));
-            }
-        }
-    }
-    
-    [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel.Design.AppConfigCustomizer", "4.3.1.0")]
-    [System.Runtime.Serialization.DataContractAttribute(Namespace="http://schemas.datacontract.org/2004/07/RaltalioServices.Entity")]
-    [System.SerializableAttribute()]
-    public partial class TwitterUser : object, System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged {
-        
-        [System.NonSerializedAttribute()]
-        private System.Runtime.Serialization.ExtensionDataObject extensionDataField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private long IDField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private bool IsFollowField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private bool IsFollowerField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private bool IsProtectedField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private string LocationField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private string ProfileImageUrlField;
-        
-        [System.Runtime.Serialization.OptionalFieldAttribute()]
-        private string ScreenNameField;
-        
-        [global::System.ComponentModel.BrowsableAttribute(false)]
-        public System.Runtime.Serialization.ExtensionDataObject ExtensionData {
-            get {
-                return this.extensionDataField;
-            }
-            set {
-                this.extensionDataField = value;
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public long ID {
-            get {
-                return this.IDField;
-            }
-            set {
-                this.IDField = value;
-                this.RaisePropertyChanged("ID");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public bool IsFollow {
-            get {
-                return this.IsFollowField;
-            }
-            set {
-                this.IsFollowField = value;
-                this.RaisePropertyChanged("IsFollow");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public bool IsFollower {
-            get {
-                return this.IsFollowerField;
-            }
-            set {
-                this.IsFollowerField = value;
-                this.RaisePropertyChanged("IsFollower");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public bool IsProtected {
-            get {
-                return this.IsProtectedField;
-            }
-            set {
-                this.IsProtectedField = value;
-                this.RaisePropertyChanged("IsProtected");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public string Location {
-            get {
-                return this.LocationField;
-            }
-            set {
-                this.LocationField = value;
-                this.RaisePropertyChanged("Location");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public string ProfileImageUrl {
-            get {
-                return this.ProfileImageUrlField;
-            }
-            set {
-                this.ProfileImageUrlField = value;
-                this.RaisePropertyChanged("ProfileImageUrl");
-            }
-        }
-        
-        [System.Runtime.Serialization.DataMemberAttribute()]
-        public string ScreenName {
-            get {
-                return this.ScreenNameField;
-            }
-            set {
-                this.ScreenNameField = value;
-                this.RaisePropertyChanged("ScreenName");
             }
         }
         
