@@ -66,6 +66,29 @@ namespace RaltalioService
             }
         }
 
+        public RaltalioService.DataContracts.ReturnOAuthString GetAccessToken(RaltalioService.DataContracts.OAuthCredentials oauth_cred)
+        {
+            TLiB.Twitter tObj;
+
+            //initialize the Twitter object with our oauth credentials
+            try
+            {
+                tObj = new TLiB.Twitter(Cast.CastToOAuthCredentials(oauth_cred));
+
+                TLiB.ReturnOAuthString rOAuthDataReturn = tObj.GetAccessToken();
+
+                return Cast.CastToOAuthDataReturn(rOAuthDataReturn);
+            }
+            catch (TLiB.TwitterException tException)
+            {
+                throw TwitterErrorHandler.Handle(tException);
+            }
+            catch (Exception ex)
+            {
+                throw ex;
+            }
+        }
+
         public RaltalioService.DataContracts.ReturnOAuthString ValidatePIN(RaltalioService.DataContracts.OAuthCredentials oauth_cred, string PIN)
         {
             TLiB.Twitter tObj;
@@ -114,7 +137,7 @@ namespace RaltalioService
             {
                 tObj = new TLiB.Twitter(Cast.CastToOAuthCredentials(oauth_cred));
 
-                TLiB.ReturnLookupScreenName rTwitterLookup = tObj.Lookup(list, TLiB.LookupType.ScreenName, TLiB.LookupCollectionType.Both);
+                TLiB.ReturnLookupScreenName rTwitterLookup = tObj.Lookup(list, TLiB.LookupType.ScreenNames, TLiB.LookupCollectionType.Normal);
 
                 return Cast.CastToLookupScreenName(rTwitterLookup);
             }
@@ -137,7 +160,7 @@ namespace RaltalioService
             {
                 tObj = new TLiB.Twitter(Cast.CastToOAuthCredentials(oauth_cred));
 
-                TLiB.ReturnLookupUserId rTwitterLookup = tObj.Lookup(list, TLiB.LookupType.UserIds, TLiB.LookupCollectionType.Both);
+                TLiB.ReturnLookupUserId rTwitterLookup = tObj.Lookup(list, TLiB.LookupType.UserIds, TLiB.LookupCollectionType.Normal);
 
                 return Cast.CastToLookupUserId(rTwitterLookup);
             }
@@ -160,7 +183,7 @@ namespace RaltalioService
             {
                 tObj = new TLiB.Twitter(Cast.CastToOAuthCredentials(oauth_cred));
 
-                TLiB.ReturnLookupScreenName rTwitterLookup = tObj.Lookup(list, TLiB.LookupType.ScreenName, TLiB.LookupCollectionType.Both);
+                TLiB.ReturnLookupScreenName rTwitterLookup = tObj.Lookup(list, TLiB.LookupType.ScreenNames, TLiB.LookupCollectionType.Normal);
 
                 return Cast.CastToLookupScreenName(rTwitterLookup);
             }
@@ -183,7 +206,7 @@ namespace RaltalioService
             {
                 tObj = new TLiB.Twitter(Cast.CastToOAuthCredentials(oauth_cred));
 
-                TLiB.ReturnLookupUserId rTwitterLookup = tObj.Lookup(list, TLiB.LookupType.UserIds, TLiB.LookupCollectionType.Both);
+                TLiB.ReturnLookupUserId rTwitterLookup = tObj.Lookup(list, TLiB.LookupType.UserIds, TLiB.LookupCollectionType.Normal);
 
                 return Cast.CastToLookupUserId(rTwitterLookup);
             }
