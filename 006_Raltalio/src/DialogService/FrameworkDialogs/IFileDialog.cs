@@ -1,0 +1,26 @@
+namespace Raltalio.DialogService.FrameworkDialogs
+{
+    /// <summary>
+    /// The settings a file dialog is opened with, and the names chosen in it.
+    /// </summary>
+    public interface IFileDialog
+    {
+        bool AddExtension { get; set; }
+
+        bool CheckFileExists { get; set; }
+
+        bool CheckPathExists { get; set; }
+
+        string DefaultExt { get; set; }
+
+        string FileName { get; set; }
+
+        string[] FileNames { get; set; }
+
+        string Filter { get; set; }
+
+        string InitialDirectory { get; set; }
+
+        string Title { get; set; }
+    }
+}
