@@ -2,11 +2,8 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Ink;
 using System.Windows.Media.Animation;
-using Raltalio.Common.Subscriptions;
-using Raltalio.Common.Settings;
 using Raltalio.Common.Vars;
 using System.Windows.Forms;
-using Raltalio.Common.Vars.XMLKicks;
 
 namespace Raltalio.View
 {

@@ -21,7 +21,6 @@ using System.Threading;
 using System.Timers;
 using System.Linq.Expressions;
 using Expression = System.Linq.Expressions.Expression;
-using Raltalio.KeyPress;
 
 namespace Raltalio.ViewModel
 {

@@ -3,7 +3,6 @@ using System.Collections;
 using System.Collections.Generic;
 using System.Collections.Specialized;
 using System.ComponentModel;
-using System.Data.Entity.Validation;
 using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
@@ -21,14 +20,10 @@ using Raltalio.DialogService;
 using Raltalio.ErrorReporter;
 using Raltalio.Model;
 using Raltalio.Model.Common;
-using Raltalio.Model.Common.Simple;
 using Raltalio.Model.RaltalioServiceRef;
 using Raltalio.Common.Vars;
 using Raltalio.DAL;
-using tv.lighthouse;
 using Raltalio.View;
-using vue.intrn.ProcessMonitor;
-using vue.intrn.Reflection;
 
 namespace Raltalio.ViewModel
 {

@@ -9,7 +9,6 @@ using Raltalio.Common.Vars;
 using System.Data;
 using Raltalio.ErrorReporter;
 using Raltalio.Model.RaltalioServiceRef;
-using Raltalio.Common.Tools;
 using System.Windows;
 
 namespace Raltalio.ViewModel

@@ -7,7 +7,7 @@ using Raltalio.DAL;
 using Raltalio.Model.Common;
 using Raltalio.Model.RaltalioServiceRef;
 using Raltalio.ErrorReporter;
-using Raltalio.Common;
+using Vars = Raltalio.Common.Vars;
 
 namespace Raltalio.ViewModel
 {

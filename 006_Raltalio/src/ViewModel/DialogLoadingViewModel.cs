@@ -3,7 +3,6 @@ using System.Windows;
 using Raltalio;
 using Raltalio.Common;
 using Raltalio.DAL;
-using tv.kernel;
 
 namespace Raltalio.ViewModel
 {

@@ -481,7 +481,7 @@ namespace Raltalio.ViewModel
                                                 }
                                                 else
                                                 {
-                                                    lT = Log.EnumLogType.BugFixing;
+                                                    lT = Log.EnumLogType.BugFixed;
                                                 }
                                                 lg.Add(new Log(dt, lT, detail.InnerText.Trim()));
                                             }

@@ -5,12 +5,9 @@ using Raltalio.Model;
 using Raltalio.ErrorReporter;
 using Raltalio.Model.RaltalioServiceRef;
 using System.Windows;
-using Raltalio.DALPolicy;
-using Raltalio.AppLib;
 using Raltalio.Common.Vars;
 using Raltalio.DAL;
 using System.Data.Objects;
-using Raltalio.Extension;
 using Raltalio.DialogService;
 using Raltalio.Model.Common;
 

@@ -14,7 +14,7 @@ using Raltalio;
 using Raltalio.Model;
 using Raltalio.DAL;
 using Raltalio.DialogService;
-using Raltalio.Common;
+using Vars = Raltalio.Common.Vars;
 using Raltalio.ErrorReporter;
 
 namespace Raltalio.ViewModel

@@ -8,7 +8,6 @@ using Raltalio.ViewModel;
 using Raltalio.DAL;
 using System.Windows.Controls;
 using System.Windows;
-using Raltalio.Common.Vars.TwitterAPIEndpoints;
 
 namespace Raltalio.ViewModel
 {
