@@ -164,6 +164,15 @@ namespace Raltalio.DAL
                         non_Query.ExecuteNonQuery();
                     }
                 }
+                // The application database holds the application's own consumer key and secret,
+                // which the client reads back from vendor_credentials.
+                if (db_type == DBType.App)
+                {
+                    non_Query.CommandText = "INSERT INTO vendor_credentials (ConsumerKey, ConsumerSecret) VALUES (@ConsumerKey, @ConsumerSecret)";
+                    non_Query.Parameters.AddWithValue("@ConsumerKey", ApplicationLevel.consumer_key);
+                    non_Query.Parameters.AddWithValue("@ConsumerSecret", ApplicationLevel.consumer_secret);
+                    non_Query.ExecuteNonQuery();
+                }
                 
                 conn_transaction.Commit();
                 conn_transaction.Dispose();
