@@ -48,9 +48,11 @@ Friend Class ResponseParser
     End Function
 
     ''' <summary>
-    ''' True when the whole text reads as JSON, e.g. "ok" in quotes or {"a":1}.
+    ''' True when the whole text reads as JSON, e.g. "ok" in quotes or {"a":1}. Blank text is no JSON,
+    ''' though the reader passes it.
     ''' </summary>
     Friend Shared Function IsValidJson(ByVal raw_data As String) As Boolean
+        If String.IsNullOrWhiteSpace(raw_data) Then Return False
         Try
             Using reader As XmlDictionaryReader = JsonReaderWriterFactory.CreateJsonReader(Encoding.UTF8.GetBytes(raw_data), XmlDictionaryReaderQuotas.Max)
                 While reader.Read()

@@ -70,6 +70,7 @@ Public Class ResponseParserTests
         Assert.True(ResponseParser.IsValidJson("{""a"":[1,true,null]}"))
         Assert.False(ResponseParser.IsValidJson("<ok/>"))
         Assert.False(ResponseParser.IsValidJson("{""a"":"))
+        Assert.False(ResponseParser.IsValidJson(""))
     End Sub
 
     <Fact>
