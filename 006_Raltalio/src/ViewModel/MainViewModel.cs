@@ -85,6 +85,7 @@ namespace Raltalio.ViewModel
                 if (_workspaces == null)
                 {
                     _workspaces = new ObservableCollectionEx<WorkspaceViewModel>();
+                    _workspaces.CollectionChanged += OnWorkspacesChanged;
                 }
                 return _workspaces;
             }
