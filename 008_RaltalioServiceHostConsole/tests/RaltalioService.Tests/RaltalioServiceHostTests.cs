@@ -3,6 +3,7 @@ using System.IO;
 using System.Reflection;
 using System.ServiceModel;
 using System.ServiceProcess;
+using System.Threading;
 using RaltalioServiceHostConsole;
 using Xunit;
 
@@ -18,7 +19,12 @@ namespace RaltalioService.Tests
 
         public HostFixture()
         {
-            Call("OnStart", new object[] { new string[0] });
+            // Another test run (the model's) may hold the host's address for a moment: wait for it.
+            for (int attempt = 1; ; attempt++)
+            {
+                try { Call("OnStart", new object[] { new string[0] }); return; }
+                catch (TargetInvocationException) when (attempt < 30) { Thread.Sleep(1000); }
+            }
         }
 
         public T Channel<T>()
