@@ -481,7 +481,7 @@ namespace Raltalio.ViewModel
 
             SQLiteCommand sqlQuery = new SQLiteCommand(query, sqlConn);
 
-            sqlQuery.Parameters.Add(new SQLiteParameter("@tid", System.Data.DbType.Int32));
+            sqlQuery.Parameters.Add(new SQLiteParameter("@tid", System.Data.DbType.Int64));
             sqlQuery.Parameters.Add(new SQLiteParameter("@screen_name", System.Data.DbType.String));
             sqlQuery.Parameters.Add(new SQLiteParameter("@name", System.Data.DbType.String));
             sqlQuery.Parameters.Add(new SQLiteParameter("@description", System.Data.DbType.String));
@@ -505,7 +505,7 @@ namespace Raltalio.ViewModel
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_is_truncated", System.Data.DbType.Boolean));
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_is_favourited", System.Data.DbType.Boolean));
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_in_reply_to_status_id", System.Data.DbType.UInt64));
-            sqlQuery.Parameters.Add(new SQLiteParameter("@status_in_reply_to_user_id", System.Data.DbType.UInt32));
+            sqlQuery.Parameters.Add(new SQLiteParameter("@status_in_reply_to_user_id", System.Data.DbType.Int64));
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_in_reply_to_screen_name", System.Data.DbType.String));
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_retweet_count", System.Data.DbType.Int32));
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_is_retweeted", System.Data.DbType.Boolean));
@@ -556,7 +556,7 @@ namespace Raltalio.ViewModel
 
             SQLiteCommand sqlQuery = new SQLiteCommand(query, sqlConn);
 
-            sqlQuery.Parameters.Add(new SQLiteParameter("@tid", System.Data.DbType.Int32));
+            sqlQuery.Parameters.Add(new SQLiteParameter("@tid", System.Data.DbType.Int64));
             sqlQuery.Parameters.Add(new SQLiteParameter("@screen_name", System.Data.DbType.String));
             sqlQuery.Parameters.Add(new SQLiteParameter("@name", System.Data.DbType.String));
             sqlQuery.Parameters.Add(new SQLiteParameter("@description", System.Data.DbType.String));
@@ -580,7 +580,7 @@ namespace Raltalio.ViewModel
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_is_truncated", System.Data.DbType.Boolean));
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_is_favourited", System.Data.DbType.Boolean));
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_in_reply_to_status_id", System.Data.DbType.UInt64));
-            sqlQuery.Parameters.Add(new SQLiteParameter("@status_in_reply_to_user_id", System.Data.DbType.UInt32));
+            sqlQuery.Parameters.Add(new SQLiteParameter("@status_in_reply_to_user_id", System.Data.DbType.Int64));
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_in_reply_to_screen_name", System.Data.DbType.String));
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_retweet_count", System.Data.DbType.Int32));
             sqlQuery.Parameters.Add(new SQLiteParameter("@status_is_retweeted", System.Data.DbType.Boolean));
