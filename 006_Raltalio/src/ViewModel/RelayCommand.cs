@@ -4,46 +4,19 @@ using System.Windows.Input;
 namespace Raltalio.ViewModel
 {
     /// <summary>
-    /// A command that runs the action it is built with. Dispose releases the action; a disposed
-    /// command can no longer execute.
+    /// A command that runs the action it is built with, on the parameter as it comes.
     /// </summary>
-    public class RelayCommand : ICommand, IDisposable
+    public class RelayCommand : RelayCommand<object>
     {
-        private Action<object> _execute;
-
         public RelayCommand(Action<object> execute)
+            : base(execute)
         {
-            if (execute == null)
-                throw new ArgumentNullException("execute");
-            _execute = execute;
-        }
-
-        public event EventHandler CanExecuteChanged
-        {
-            add { CommandManager.RequerySuggested += value; }
-            remove { CommandManager.RequerySuggested -= value; }
-        }
-
-        public bool CanExecute(object parameter)
-        {
-            return _execute != null;
-        }
-
-        public void Execute(object parameter)
-        {
-            Action<object> execute = _execute;
-            if (execute != null)
-                execute(parameter);
-        }
-
-        public void Dispose()
-        {
-            _execute = null;
         }
     }
 
     /// <summary>
-    /// A command whose parameter is cast to T before the action runs.
+    /// A command whose parameter is cast to T before the action runs. Dispose releases the action;
+    /// a disposed command can no longer execute.
     /// </summary>
     public class RelayCommand<T> : ICommand, IDisposable
     {
