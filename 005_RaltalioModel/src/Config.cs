@@ -12,7 +12,8 @@ namespace Raltalio.Model.Common
 
         public static class ErrorMsg
         {
-            public const string UNKNOWN_ERROR = ErrorVars.error_ServiceOffline;
+            // The client's handler tells the offline service by this prefix and shows its own text.
+            public const string UNKNOWN_ERROR = "Service Offline";
             public const string NO_INTERNET = ErrorVars.error_TwitterNoInternet;
             public const string PIN_FAIL = ErrorVars.error_ValidationInvalidCodeDisplay;
             public const string GENERAL_ERROR = ErrorVars.error_ValidationGeneralDisplay;
