@@ -431,6 +431,7 @@ namespace Raltalio.ViewModel
             }
             _dal.Dispose();
             _dal = null;
+            _usere = null;
             LoadMainLoginViewModel();
         }
         #endregion
