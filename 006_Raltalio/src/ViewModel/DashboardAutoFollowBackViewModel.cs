@@ -1742,8 +1742,9 @@ namespace Raltalio.ViewModel
                     {
                         // "Lookup all" switches itself off once a query finds no more rows without
                         // a screen name. Until then, each refresh and each scroll pause fetches
-                        // another batch.
+                        // another batch. No lookup starts, so nothing else hides the overlay.
                         _lookupall = false;
+                        HideBusy();
                     }
                 }
             }
