@@ -19,6 +19,7 @@ Friend Class TwitterResponse
 
     Friend Sub New(ByVal raw_data As String, ByVal remaining_hits As Integer, ByVal hourly_limit As Integer, ByVal reset_time_seconds As Integer, ByVal reset_date_time As Date)
         RawData = raw_data
+        _rateLimit = New TLiB.TwitterRateLimit
         _rateLimit.HourlyLimit = hourly_limit
         _rateLimit.RemainingHits = remaining_hits
         _rateLimit.ResetDateTime = reset_date_time

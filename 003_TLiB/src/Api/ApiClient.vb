@@ -146,7 +146,7 @@ Friend Class ApiClient
             End With
             Throw twitterError
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Function
 
@@ -173,7 +173,8 @@ Friend Class ApiClient
     ''' <summary>
     ''' Reads the next double-quoted value at or after position and moves position just past its
     ''' closing quote, so repeated calls walk through the text. When no opening quote is found, it
-    ''' returns empty and position becomes 0.
+    ''' returns empty and position becomes 0; when no closing quote is found, it returns the rest of
+    ''' the text and position becomes 0.
     ''' </summary>
     Friend Function ReadQuoted(ByVal text As String, ByRef position As Integer) As String
         Dim openIndex As Integer = text.IndexOf(""""c, position)
@@ -185,7 +186,8 @@ Friend Class ApiClient
             Do
                 closeIndex = text.IndexOf(""""c, position)
                 position = closeIndex + 1
-            Loop While text.Substring(closeIndex - 1, 1) = StringTable.ReadPackedString(3192)
+            Loop While closeIndex <> -1 AndAlso text.Substring(closeIndex - 1, 1) = StringTable.ReadPackedString(3192)
+            If closeIndex = -1 Then closeIndex = text.Length
             Return text.Substring(openIndex + 1, closeIndex - openIndex - 1)
         End If
     End Function

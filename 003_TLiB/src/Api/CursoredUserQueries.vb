@@ -121,7 +121,12 @@ Friend Class CursoredUserQueries
     Friend Shared Function GetFriends(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal skipStatus As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
         Try
             Dim response As TwitterResponse
-            Dim url As String = String.Format(ApiClient.FriendIdEndpoints.Url & StringTable.ReadPackedString(5167), screenName)
+            Dim url As String
+            If skipStatus Then
+                url = String.Format(ApiClient.FriendIdEndpoints.Url & StringTable.ReadPackedString(5110), screenName)
+            Else
+                url = String.Format(ApiClient.FriendIdEndpoints.Url & StringTable.ReadPackedString(5167), screenName)
+            End If
             If includeEntities Then
                 url = String.Format(url & StringTable.ReadPackedString(5065))
             End If

@@ -201,7 +201,9 @@ Namespace Api
         Dim simpleOAuthValues As Dictionary(Of String, String) = New Dictionary(Of String, String)
 
         If Not String.IsNullOrEmpty(callParameters.OAuthCredentials.OAuthToken) Then simpleOAuthValues.Add(TokenParameter, callParameters.OAuthCredentials.OAuthToken)
-        simpleOAuthValues.Add(CallbackParameter, callParameters.OAuthCredentials.OAuthCallbackURL)
+        ' As in the signature base, the optional values are sent only when present.
+        If Not String.IsNullOrEmpty(callParameters.OAuthCredentials.OAuthCallbackURL) Then simpleOAuthValues.Add(CallbackParameter, callParameters.OAuthCredentials.OAuthCallbackURL)
+        If Not String.IsNullOrEmpty(callParameters.OAuthCredentials.OAuthVerifier) Then simpleOAuthValues.Add(VerifierParameter, callParameters.OAuthCredentials.OAuthVerifier)
         simpleOAuthValues.Add(ConsumerKeyParameter, callParameters.OAuthCredentials.ConsumerKey)
         simpleOAuthValues.Add(NonceParameter, callParameters.Nonce)
         simpleOAuthValues.Add(SignatureMethodParameter, callParameters.OAuthSignatureType)
@@ -222,7 +224,7 @@ Namespace Api
           Header.Append(top).Append("=""").Append(val).Append(StringTable.ReadPackedString(2010))
         Next
         ' Drops the single character appended after the last pair. The dictionary always holds at
-        ' least seven entries, so the scheme prefix is never cut.
+        ' least six entries, so the scheme prefix is never cut.
         Header.Length -= 1
 
         tempRequest.Headers.Add(HttpRequestHeader.Authorization, Header.ToString())

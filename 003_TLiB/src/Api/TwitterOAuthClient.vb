@@ -62,9 +62,10 @@ Friend Class TwitterOAuthClient
 
                     ' Get the request token data
                     If nvRequestToken(StringTable.ReadPackedString(1709)) IsNot Nothing Then
-                        ' The token is stored on Credentials so that the following access-token
-                        ' request is signed with it.
+                        ' The token and its secret are stored on Credentials so that the following
+                        ' access-token request is signed with them.
                         Credentials.OAuthToken = nvRequestToken(StringTable.ReadPackedString(1709))
+                        Credentials.OAuthTokenSecret = nvRequestToken(StringTable.ReadPackedString(2507))
                         ' When the response has no token, UserData stays Nothing.
                         sUserData = StringTable.ReadPackedString(2255) & StringTable.ReadPackedString(2326) & nvRequestToken(StringTable.ReadPackedString(1709))
                     End If
@@ -114,9 +115,10 @@ Friend Class TwitterOAuthClient
 
                     ' Get the request token data
                     If nvRequestToken(StringTable.ReadPackedString(1709)) IsNot Nothing Then
-                        ' As in GetRequestToken, the token is kept on Credentials for the
-                        ' access-token step.
+                        ' As in GetRequestToken, the token and its secret are kept on Credentials
+                        ' for the access-token step.
                         Credentials.OAuthToken = nvRequestToken(StringTable.ReadPackedString(1709))
+                        Credentials.OAuthTokenSecret = nvRequestToken(StringTable.ReadPackedString(2507))
                         sUserData = StringTable.ReadPackedString(2353) & StringTable.ReadPackedString(2326) & nvRequestToken(StringTable.ReadPackedString(1709))
                     End If
 

@@ -63,9 +63,10 @@ Namespace Api
             Dim rx As New Regex("(?<wkday>\w+),\s(?<mday>\d+)\s(?<mon>\w+)\s(?<year>\d+)\s(?<hour>\d+):(?<mins>\d+):(?<secs>\d+)\s(?<offset>(\+|-)\d+)")
             Dim m As Match = rx.Match(s)
 
-            ' The example becomes "2009 Apr 08 19:22:10 +0000". DateTime.Parse converts the offset
-            ' to local time, and text that does not match throws FormatException.
-            Return DateTime.Parse(String.Format("{0} {1} {2} {3}:{4}:{5} {6}", m.Groups("year").Value, m.Groups("mon").Value, m.Groups("mday").Value, m.Groups("hour").Value, m.Groups("mins").Value, m.Groups("secs").Value, m.Groups("offset").Value))
+            ' The example becomes "2009 Apr 08 19:22:10 +0000". DateTime.Parse reads the English
+            ' month name whatever the current culture, converts the offset to local time, and text
+            ' that does not match throws FormatException.
+            Return DateTime.Parse(String.Format("{0} {1} {2} {3}:{4}:{5} {6}", m.Groups("year").Value, m.Groups("mon").Value, m.Groups("mday").Value, m.Groups("hour").Value, m.Groups("mins").Value, m.Groups("secs").Value, m.Groups("offset").Value), Globalization.CultureInfo.InvariantCulture)
         End Function
 
     End Class

@@ -309,7 +309,7 @@ Public Class Twitter
 
             For i As Integer = 0 To LookupCount - 1
                 If list.Item(i) IsNot Nothing Then
-                    If i = 0 Then
+                    If var = "" Then
                         var = list.Item(i)
                     Else
                         var = var + "," + list.Item(i)
@@ -390,7 +390,7 @@ Public Class Twitter
 
             For i As Integer = 0 To LookupCount - 1
                 If screen_names(i) IsNot Nothing Then
-                    If i = 0 Then
+                    If var = "" Then
                         var = screen_names(i)
                     Else
                         var = var + "," + screen_names(i)

@@ -21,7 +21,8 @@ Public Class TwitterStatus
         Me.ID = Api.XmlValueReader.ParseLong(StatusNode("id"))
         Me.Text = Api.XmlValueReader.GetText(StatusNode("text"))
         Me.SourceName = Api.XmlValueReader.GetText(StatusNode("source"))
-        Me.SourceURL = Api.XmlValueReader.GetText(StatusNode("source"))
+        ' The source is a link such as <a href="http://x.com">X</a>; SourceURL is its address.
+        Me.SourceURL = System.Text.RegularExpressions.Regex.Match(Me.SourceName, "href=""([^""]*)""").Groups(1).Value
 
         Me.IsTruncated = Api.XmlValueReader.ParseBool(StatusNode("truncated"))
         Me.IsFavorited = Api.XmlValueReader.ParseBool(StatusNode("favorited"))
@@ -170,7 +171,7 @@ Public Class TwitterUser
             Return _ProfileUseBackgroundImage
         End Get
         Set(ByVal value As Boolean)
-            _ProfileUseBackgroundImage = False
+            _ProfileUseBackgroundImage = value
         End Set
     End Property
     Public Property ScreenName() As String Implements ITwitterUser.ScreenName

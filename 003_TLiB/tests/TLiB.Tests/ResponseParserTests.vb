@@ -23,17 +23,26 @@ Public Class ResponseParserTests
         Assert.Equal(DeliveryDevice.sms, user.Notifications)
         Assert.Equal(&HDE, user.ProfileBackgroundColor.G)
         Assert.Equal(New DateTime(2009, 4, 8, 19, 22, 10, DateTimeKind.Utc), user.CreatedAt.ToUniversalTime())
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ar-SA")
+        Try
+            Assert.Equal(user.CreatedAt, ResponseParser.ParseUser(UserXml(12, "alice")).CreatedAt)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
     Public Sub ParseStatuses_ReadsEveryStatusWithItsUser()
         Dim statuses = ResponseParser.ParseStatuses("<statuses type=""array"">" & vbLf &
-            "<status><id>7</id><text>hello</text><favorited>true</favorited>" & UserXml(12, "alice") & "</status>" & vbLf &
+            "<status><id>7</id><text>hello</text><favorited>true</favorited>" & UserXml(12, "alice") &
+            "<source>&lt;a href=&quot;http://x.com&quot;&gt;X&lt;/a&gt;</source></status>" & vbLf &
             "<status><id>8</id><text>bye</text></status></statuses>")
         Assert.Equal(2, statuses.Count)
         Assert.Equal("hello", statuses(0).Text)
         Assert.True(statuses(0).IsFavorited)
         Assert.Equal("alice", statuses(0).User.ScreenName)
+        Assert.Equal("http://x.com", statuses(0).SourceURL)
         Assert.Equal(8L, statuses(1).ID)
         Assert.Null(statuses(1).User)
     End Sub
