@@ -11,8 +11,8 @@ namespace Raltalio.Model
         [DllImport("kernel32.dll")]
         public static extern bool SetProcessWorkingSetSize(
             IntPtr proc,
-            int min,
-            int max);
+            IntPtr min,
+            IntPtr max);
 
         [DllImport("psapi.dll")]
         public static extern bool EmptyWorkingSet(IntPtr hProcess);
@@ -34,7 +34,7 @@ namespace Raltalio.Model
                 {
                     // Passing -1 for both sizes asks Windows to trim the working set as far as it
                     // can; the pages move out of RAM and are not freed.
-                    SetProcessWorkingSetSize(Process.GetCurrentProcess().Handle, -1, -1);
+                    SetProcessWorkingSetSize(Process.GetCurrentProcess().Handle, (IntPtr)(-1), (IntPtr)(-1));
                 }
             }
             catch (Exception ex)

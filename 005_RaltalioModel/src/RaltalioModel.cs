@@ -62,6 +62,12 @@ namespace Raltalio.Model
         private List<long> tmpFollowings;
         private List<long> tmpFollowers;
         private int _lookupCounter;
+        // Retries in a row after a protocol or endpoint error, one counter for each call.
+        private int _verifyCounter;
+        private int _followingsCounter;
+        private int _followersCounter;
+        private int _followCounter;
+        private int _unFollowCounter;
 
         #endregion
 
@@ -100,6 +106,7 @@ namespace Raltalio.Model
                 OAuthCredentials.OAuthTokenSecret = oauth_access_token_secret;
             }
             catch (Exception ex) {
+                if (client != null) client.Abort();
                 // A name-resolution failure is rethrown as the generic unknown error and is not
                 // reported.
                 if (ex.Message.StartsWith("The remote name could not be resolved")) {
@@ -146,6 +153,7 @@ namespace Raltalio.Model
                 }
             }
             catch (Exception ex) {
+                IsSyncInProgress = false;
                 ErrorReporter.ErrorReporting.Report(
                     "Sync Error - BB#002", OAuthCredentials.tUserId, OAuthCredentials.tUserScreenName, ex);
                 throw ex;
@@ -168,12 +176,11 @@ namespace Raltalio.Model
                         syncStatus.IsProcessed = true;
                         IsSyncInProgress = false;
 
-                        // SyncCompleted is raised only when both SyncProgress and SyncCompleted
-                        // have subscribers; with either one missing, the sync ends silently.
-                        if (SyncCompleted != null && SyncProgress != null) {
+                        // Each event is raised when it has subscribers.
+                        if (SyncProgress != null)
                             SyncProgress(syncStatus);
+                        if (SyncCompleted != null)
                             SyncCompleted(true, false, _tUser, snapped, "");
-                        }
                     }
                 }
             }
@@ -231,6 +238,8 @@ namespace Raltalio.Model
 
                             ErrorReporter.ErrorReporting.Report(
                                 "Service.GetAuthorizationLink :: ", OAuthCredentials.tUserId, OAuthCredentials.tUserScreenName, _result.Error);
+                            if (AuthorizationLinkCompleted != null)
+                                AuthorizationLinkCompleted(false, "", Config.ErrorMsg.GENERAL_ERROR);
                             return;
                         }
 
@@ -332,11 +341,11 @@ namespace Raltalio.Model
         /// <returns></returns>
         public bool IsOnline()
         {
+            // A separate short-lived client is used, so the shared client field stays as it was.
+            RaltalioServiceRef.TwitterServiceClient client = null;
             try
             {
-                // A separate short-lived client is used, so the shared client field stays as it
-                // was.
-                RaltalioServiceRef.TwitterServiceClient client = new RaltalioServiceRef.TwitterServiceClient(Config.WebSvcEndPoint);
+                client = new RaltalioServiceRef.TwitterServiceClient(Config.WebSvcEndPoint);
                 
                 bool is_online = client.IsOnline();
                 client.Close();
@@ -345,6 +354,7 @@ namespace Raltalio.Model
             }
             catch (Exception ex)
             {
+                if (client != null) client.Abort();
                 if (ex.Message.StartsWith("The remote name could not be resolved")) {
                     throw new Exception(Config.ErrorMsg.UNKNOWN_ERROR);
                 }
@@ -387,13 +397,14 @@ namespace Raltalio.Model
                         }
 
                         if (_result.Error != null) {
-                            if (_result.Error.Message.Contains("ProtocolException") || _result.Error.Message.ToLower().Contains("endpoint"))
+                            if ((_result.Error.Message.Contains("ProtocolException") || _result.Error.Message.ToLower().Contains("endpoint")) && ++_verifyCounter <= 2)
                             {
-                                // Protocol and endpoint errors retry with no limit, each retry on
-                                // a fresh client.
+                                // Protocol and endpoint errors retry twice in a row, each retry on
+                                // a fresh client; a third one ends as the other errors do.
                                 VerifyCredentials();
                                 return;
                             }
+                            _verifyCounter = 0;
                             if (_result.Error.Message == "TimeoutException")
                             {
                                 // Timeouts end the sync as revoked (is_revoked = true), unlike the
@@ -421,6 +432,7 @@ namespace Raltalio.Model
                             
                         }
 
+                        _verifyCounter = 0;
                         RaltalioServiceRef.TwitterUser result = _result.Result;
 
                         _tUser = result;
@@ -469,6 +481,9 @@ namespace Raltalio.Model
                     }
                 }
 
+                // The first page starts a new list, with or without Sync.
+                if (cursor == "-1") tmpFollowings = new List<long>();
+
                 RaltalioServiceRef.TwitterServiceClient tmpClient = new RaltalioServiceRef.TwitterServiceClient(Config.WebSvcEndPoint);
                 EventHandler<RaltalioServiceRef.GetFollowingsIdsByUserIdCompletedEventArgs> handler = null;
                 handler = delegate(object __, RaltalioServiceRef.GetFollowingsIdsByUserIdCompletedEventArgs _result) 
@@ -484,13 +499,15 @@ namespace Raltalio.Model
                     }
 
                     if (_result.Error != null) {
-                        if (_result.Error.Message.ToLower().Contains("protocolexception") || _result.Error.Message.ToLower().Contains("endpoint"))
+                        if ((_result.Error.Message.ToLower().Contains("protocolexception") || _result.Error.Message.ToLower().Contains("endpoint")) && ++_followingsCounter <= 2)
                         {
                             // Retries the same page with the same cursor, so ids already gathered
-                            // stay and nothing is appended twice. The retry has no limit.
+                            // stay and nothing is appended twice. It retries twice in a row; a
+                            // third such error ends as the other errors do.
                             GetFollowingsIdsByUserId(user_id, cursor);
                             return;
                         }
+                        _followingsCounter = 0;
                         if (_result.Error.Message.ToLower().Contains("too many requests"))
                         {
                             if (IsSyncInProgress) SyncStop();
@@ -514,11 +531,11 @@ namespace Raltalio.Model
                          return;
                     }
 
+                    _followingsCounter = 0;
                     RaltalioServiceRef.TwitterFollowingIds tIds = _result.Result;
 
                     // Pages are appended as they arrive, so tmpFollowings only holds the full list
-                    // once the cursor "0" page is in; it is never cleared here, so it must be
-                    // reset before a new run (Sync does this).
+                    // once the cursor "0" page is in; the first page's request clears it.
                     tmpFollowings.AddRange(tIds.IDS);
                     // A cursor of "0" marks the last page; any other value, including null,
                     // requests another page with the same user id.
@@ -549,6 +566,8 @@ namespace Raltalio.Model
                     else 
                     {
                         if (GetFollowingsCompleted != null) {
+                            // The last page carries the ids of every page.
+                            tIds.IDS = tmpFollowings.ToArray();
                             GetFollowingsCompleted(tIds);
                         }
                     }
@@ -581,6 +600,8 @@ namespace Raltalio.Model
                     }
                 }
 
+                if (cursor == "-1") tmpFollowers = new List<long>();
+
                 RaltalioServiceRef.TwitterServiceClient tmpClient = new RaltalioServiceRef.TwitterServiceClient(Config.WebSvcEndPoint);
                 EventHandler<RaltalioServiceRef.GetFollowersIdsByUserIdCompletedEventArgs> handler = null;
                 handler = delegate(object __, RaltalioServiceRef.GetFollowersIdsByUserIdCompletedEventArgs _result) 
@@ -597,11 +618,12 @@ namespace Raltalio.Model
                     }
 
                     if (_result.Error != null) {
-                        if (_result.Error.Message.ToLower().Contains("protocolexception") || _result.Error.Message.ToLower().Contains("endpoint"))
+                        if ((_result.Error.Message.ToLower().Contains("protocolexception") || _result.Error.Message.ToLower().Contains("endpoint")) && ++_followersCounter <= 2)
                         {
                             GetFollowersIdsByUserId(user_id, cursor);
                             return;
                         }
+                        _followersCounter = 0;
                         if (_result.Error.Message.ToLower().Contains("too many requests"))
                         {
                             if (IsSyncInProgress) SyncStop();
@@ -625,6 +647,7 @@ namespace Raltalio.Model
                         return;
                     }
 
+                    _followersCounter = 0;
                     RaltalioServiceRef.TwitterFollowerIds tIds = _result.Result;
                     
                     // Same paging rule as the followings list: ids accumulate in tmpFollowers
@@ -651,6 +674,7 @@ namespace Raltalio.Model
                     else 
                     {
                         if (GetFollowersCompleted != null) {
+                            tIds.IDS = tmpFollowers.ToArray();
                             GetFollowersCompleted(tIds);
                         }
                     }
@@ -731,9 +755,16 @@ namespace Raltalio.Model
                             }
                             return;
                         }
-                        // No-connection errors return without raising LookupCompleted, so callers
-                        // get no reply in that case.
-                        if (_result.Error.Message.ToLower() == "nointernetconnection") return;
+                        // No-connection errors are not retried; callers get null at once.
+                        if (_result.Error.Message.ToLower() == "nointernetconnection")
+                        {
+                            _lookupCounter = 0;
+                            if (LookupCompleted != null)
+                            {
+                                LookupCompleted(null);
+                            }
+                            return;
+                        }
 
                         ErrorReporter.ErrorReporting.Report(
                             "Users LookUp Failed :: ", OAuthCredentials.tUserId, OAuthCredentials.tUserScreenName, _result.Error);
@@ -796,11 +827,12 @@ namespace Raltalio.Model
 
                     if (_result.Error != null)
                     {
-                        if (_result.Error.Message.Contains("ProtocolException") || _result.Error.Message.ToLower().Contains("endpoint"))
+                        if ((_result.Error.Message.Contains("ProtocolException") || _result.Error.Message.ToLower().Contains("endpoint")) && ++_followCounter <= 2)
                         {
-                            Follow(user_id); //Retry
+                            Follow(user_id); //Retry twice in a row, then fail as the other errors do
                             return;
                         }
+                        _followCounter = 0;
                         if (_result.Error.Message.ToLower().Contains("too many requests"))
                         {
                             if (FollowCompleted != null)
@@ -820,6 +852,7 @@ namespace Raltalio.Model
                         return;
                     }
 
+                    _followCounter = 0;
                     RaltalioServiceRef.TwitterUser result = _result.Result;
                     if (FollowCompleted != null) { 
                         FollowCompleted(true, user_id, result);
@@ -861,11 +894,12 @@ namespace Raltalio.Model
 
                     if (_result.Error != null)
                     {
-                        if (_result.Error.Message.Contains("ProtocolException") || _result.Error.Message.ToLower().Contains("endpoint"))
+                        if ((_result.Error.Message.Contains("ProtocolException") || _result.Error.Message.ToLower().Contains("endpoint")) && ++_unFollowCounter <= 2)
                         {
-                            UnFollow(user_id); //Retry
+                            UnFollow(user_id); //Retry twice in a row, then fail as the other errors do
                             return;
                         }
+                        _unFollowCounter = 0;
                         if (_result.Error.Message.ToLower().Contains("too many requests"))
                         {
                             if (UnFollowCompleted != null)
@@ -885,6 +919,7 @@ namespace Raltalio.Model
                         return;
                     }
 
+                    _unFollowCounter = 0;
                     RaltalioServiceRef.TwitterUser result = _result.Result;
                     if (UnFollowCompleted != null)
                     {
@@ -915,7 +950,9 @@ namespace Raltalio.Model
                 // Uses the named endpoint configuration, not Config.WebSvcEndPoint; any exception
                 // goes to the caller unreported.
                 RaltalioServiceRef.RaltalioUpdateServiceClient tmpClient = new RaltalioServiceRef.RaltalioUpdateServiceClient("WSHttpBinding_IRaltalioUpdateService");
-                return tmpClient.UpdateExec(updater_path, target_path);
+                bool updated = tmpClient.UpdateExec(updater_path, target_path);
+                tmpClient.Close();
+                return updated;
             }
             catch (Exception ex)
             {
@@ -928,11 +965,13 @@ namespace Raltalio.Model
         #region Dispose
 
         /// <summary>
-        /// Only drops references and does not close the shared client; later calls that read
+        /// Closes the shared client and drops references; later calls that read
         /// OAuthCredentials will fail.
         /// </summary>
         public void Dispose()
         {
+            if (client != null && client.State != CommunicationState.Faulted) client.Close();
+            client = null;
             OAuthCredentials = null;
             this._tUser = null;
             this.tmpFollowings = null;

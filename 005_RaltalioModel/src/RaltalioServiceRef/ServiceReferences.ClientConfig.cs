@@ -2,7 +2,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
     
     
     [System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel.Design.AppConfigCustomizer", "4.3.1.0")]
-    [System.Runtime.Serialization.DataContractAttribute(Namespace="http://w3.org/soap/envelope/")]
+    [System.Runtime.Serialization.DataContractAttribute(Namespace="http://schemas.datacontract.org/2004/07/System.ServiceModel")]
     public partial class ExceptionDetail : object, System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged {
         
         private System.Runtime.Serialization.ExtensionDataObject extensionDataField;
@@ -47,7 +47,7 @@ namespace Raltalio.Model.RaltalioServiceRef {
             }
         }
         
-        [System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue=false, Order=1)]
+        [System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue=false)]
         public string Message {
             get {
                 return this.MessageField;
