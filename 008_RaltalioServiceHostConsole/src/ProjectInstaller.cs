@@ -63,11 +63,12 @@ namespace RaltalioServiceHostConsole
                 // Starting only after commit means a rolled-back install never starts the service.
                 base.OnCommitted(savedState);
 
-                var serviceController = new ServiceController(ServiceInstaller1.ServiceName);
-
-                if (serviceController != null && serviceController.Status != ServiceControllerStatus.Running)
+                using (var serviceController = new ServiceController(ServiceInstaller1.ServiceName))
                 {
-                    serviceController.Start();
+                    if (serviceController != null && serviceController.Status != ServiceControllerStatus.Running)
+                    {
+                        serviceController.Start();
+                    }
                 }
             }
             catch (System.Exception e)

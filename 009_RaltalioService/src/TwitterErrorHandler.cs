@@ -8,8 +8,8 @@ namespace RaltalioService
         /// <summary>
         /// Maps a network exception to a plain Exception whose message is one of a few fixed
         /// sign-in phrases when the failure is a 401 with an error hash, otherwise the original
-        /// message joined with the request and error text. The inner exception of the input is
-        /// carried over.
+        /// message joined with the request and error text of its hash, if any. The inner exception
+        /// of the input is carried over.
         /// </summary>
         public static Exception Handle(TwitterException tex)
         {
@@ -29,19 +29,19 @@ namespace RaltalioService
                         ex = new Exception(
                           "failed to validate oauth signature and token", tex.InnerException);
                     }
-                    else if (tex.Hash.error.ToLower().Contains(
+                    else if ((tex.Hash.error ?? "").ToLower().Contains(
                                "invalid oauth_verifier parameter"))
                     {
                         ex = new Exception(
                           "invalid oauth_verifier parameter", tex.InnerException);
                     }
-                    else if (tex.Hash.error.ToLower().Contains(
+                    else if ((tex.Hash.error ?? "").ToLower().Contains(
                                "invalid / expired token"))
                     {
                         ex = new Exception(
                           "invalid / expired token", tex.InnerException);
                     }
-                    else if (tex.Hash.error.ToLower().Contains(
+                    else if ((tex.Hash.error ?? "").ToLower().Contains(
                                 "could not authenticate with oauth"))
                     {
                         ex = new Exception("could not authenticate with oauth", tex.InnerException);
@@ -57,10 +57,9 @@ namespace RaltalioService
             }
             else
             {
-                // This branch reads Hash without the null check used above, so it relies on
-                // non-401 exceptions carrying a hash.
-                ex = new Exception(tex.Message + Environment.NewLine + 
-                    tex.Hash.request + Environment.NewLine + tex.Hash.error, tex.InnerException);
+                // A failure with no parsed error, such as a timeout, keeps its message alone.
+                ex = new Exception(tex.Message + (tex.Hash == null ? "" : Environment.NewLine +
+                    tex.Hash.request + Environment.NewLine + tex.Hash.error), tex.InnerException);
             }
             return ex;
 

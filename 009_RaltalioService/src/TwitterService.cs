@@ -623,8 +623,9 @@ namespace RaltalioService
             {
                 if (File.Exists(updater_path))
                 {
-                    File.Delete(updater_path);
-                    File.Move(target_path, updater_path);
+                    // Copied over the old updater, so a failed copy leaves the old one in place.
+                    File.Copy(target_path, updater_path, true);
+                    File.Delete(target_path);
                     return true;
                 }
                 else

@@ -87,4 +87,21 @@ namespace RaltalioService.Tests
             File.Delete(target);
         }
     }
+
+    public class TwitterErrorHandlerTests
+    {
+        [Fact]
+        public void HandleJoinsTheMessageWithWhatTheErrorHashHolds()
+        {
+            string unauthorized = "The remote server returned an error: (401) Unauthorized.";
+            var hash = new TLiB.TwitterException.TwitterErrorHash { request = "/1/x.xml", error = "Invalid / expired Token" };
+            Assert.Equal("invalid / expired token", TwitterErrorHandler.Handle(new TLiB.TwitterException(unauthorized, hash)).Message);
+
+            hash.error = null;
+            Assert.Equal(unauthorized + Environment.NewLine + "/1/x.xml" + Environment.NewLine,
+                TwitterErrorHandler.Handle(new TLiB.TwitterException(unauthorized, hash)).Message);
+
+            Assert.Equal("The operation has timed out", TwitterErrorHandler.Handle(new TLiB.TwitterException("The operation has timed out")).Message);
+        }
+    }
 }

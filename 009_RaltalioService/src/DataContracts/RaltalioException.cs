@@ -7,7 +7,7 @@ namespace RaltalioService.DataContracts
     /// <summary>
     /// Serializable exception carrying the network's error detail across the service boundary.
     /// </summary>
-    [DataContract]
+    [Serializable]
     internal class RaltalioException : Exception
     {
         private string _AuthType;
