@@ -58,6 +58,7 @@ namespace RaltalioUpdater
                                                                 , MessageBoxButton.OK
                                                                 , MessageBoxImage.Exclamation);
                 this.Close();
+                return;
             }
 
             // Check Raltalio Run ?
@@ -127,6 +128,7 @@ namespace RaltalioUpdater
             }
             catch (Exception)
             {
+                this.Close();
             }
         }
 
@@ -209,7 +211,7 @@ namespace RaltalioUpdater
             try
             {
                 // Try Stop Service
-                ServiceController service = new ServiceController("Raltalio");
+                using ServiceController service = new ServiceController("Raltalio");
                 KeyValuePair<string, string> pair;
 
                 if (dict.Count > 0)
@@ -310,7 +312,7 @@ namespace RaltalioUpdater
                 WebHeaderCollection header = GetHeader(_file);
                 if (header != null)
                 {
-                    size = header["content-length"].ToString();
+                    size = header["content-length"];
                     if (!long.TryParse(size, out iSize))
                     {
                         iSize = 0;
@@ -445,6 +447,7 @@ namespace RaltalioUpdater
             }
             else
             {
+                MessageBox.Show(e.Error.Message, "Raltalio", MessageBoxButton.OK, MessageBoxImage.Error);
                 ResetControls();
             }
 
@@ -484,7 +487,7 @@ namespace RaltalioUpdater
         ////////////////////////////////////////////
         private void DownloadFile(string file, string target, string url, long maxProgress)
         {
-            FileStream fs = new FileStream(file, FileMode.Create);
+            using FileStream fs = new FileStream(file, FileMode.Create);
             HttpWebRequest req = (HttpWebRequest)WebRequest.Create(url);
             req.KeepAlive = false;
 
@@ -596,20 +599,18 @@ namespace RaltalioUpdater
                 if( ex.Status == WebExceptionStatus.NameResolutionFailure)
                 {
                     // Unable to connect URL
-                    new WebException("Unable to connect URL : '" + url + "'");
                     tblLoadingDetails.Text = "ERROR: Unable to connect...";
-                    return null;
+                    throw new WebException("Unable to connect URL : '" + url + "'");
                 }
                 else if (ex.Message == "The remote server returned an error: (404) Not Found.")
                 {
                     // Invalid File URL
-                    new WebException("Invalid Feed URL: (404) Not Found");
                     tblLoadingDetails.Text = "ERROR: 404 Not Found";
-                    return null;
+                    throw new WebException("Invalid Feed URL: (404) Not Found");
                 }
                 else
                 {
-                    throw new WebException();
+                    throw;
                 }
             }
             finally
