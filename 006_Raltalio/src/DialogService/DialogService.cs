@@ -55,10 +55,19 @@ namespace Raltalio.DialogService
                 var isRegistered  = (bool)e.NewValue;
                 var wasRegistered = (bool)e.OldValue;
 
-                // Register throws when the element is already registered or has no containing
-                // Window, so the element must already be inside a Window.
+                // Register throws when the element has no containing Window. An element inside a
+                // Window is only in it once loaded, so until then it registers on Loaded.
                 if (isRegistered)
-                    ServiceLocator.Resolve<IDialogService>().Register(element);
+                {
+                    if (element is Window || Window.GetWindow(element) != null)
+                        ServiceLocator.Resolve<IDialogService>().Register(element);
+                    else
+                    {
+                        RoutedEventHandler loaded = null;
+                        loaded = (s, args) => { element.Loaded -= loaded; ServiceLocator.Resolve<IDialogService>().Register(element); };
+                        element.Loaded += loaded;
+                    }
+                }
                 else
                     ServiceLocator.Resolve<IDialogService>().Unregister(element);
             }

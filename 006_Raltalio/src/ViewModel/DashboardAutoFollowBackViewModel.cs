@@ -220,14 +220,16 @@ namespace Raltalio.ViewModel
 
         /// <summary>
         /// Bot rule: the profile still uses a default image, or it has fewer than 10 statuses (9
-        /// counts, 10 does not). The following flags are not checked here, because the source
-        /// collection is already limited to followers who are not followed back.
+        /// counts, 10 does not). As in FilterAll, only followers not yet followed back show, so a
+        /// row disappears from this view after it is followed.
         /// </summary>
         private bool FilterBot(object obj)
         {
             var x = obj as Raltalio.DAL.master_users_ff;
             if (!x.is_exclude_follow
                 && !x.is_block_follow
+                && x.is_user_following == true
+                && x.is_auth_user_following == false
                 && (x.master_twitters.profile_image_url.Contains("/default_profile_")
                     || x.master_twitters.status_count < 10))
             {
@@ -591,8 +593,8 @@ namespace Raltalio.ViewModel
         }
 
         /// <summary>
-        /// Each value gives a NotEqual test, and the tests are joined with GetOrExpr in the same
-        /// way as BuildContainsExpression. An empty list yields an always-false predicate.
+        /// The Equal tests of BuildContainsExpression, joined with GetOrExpr and negated. An empty
+        /// list yields an always-true predicate.
         /// </summary>
         public static System.Linq.Expressions.Expression<Func<TElement, bool>> BuildNotContainsExpression<TElement, TValue>(
             Expression<Func<TElement, TValue>> valueSelector, IEnumerable<TValue> values)
@@ -612,13 +614,13 @@ namespace Raltalio.ViewModel
             if (!values.Any())
             {
                 ParameterExpression peq = Expression.Parameter(typeof(TElement), "e");
-                return Expression.Lambda<Func<TElement, bool>>(Expression.Constant(false, typeof(bool)), peq);
+                return Expression.Lambda<Func<TElement, bool>>(Expression.Constant(true, typeof(bool)), peq);
             }
 
-            var equals = values.Select(value => (Expression)Expression.NotEqual(valueSelector.Body,
+            var equals = values.Select(value => (Expression)Expression.Equal(valueSelector.Body,
                                                                                     Expression.Constant(value,
                                                                                                         typeof(TValue))));
-            var body = GetOrExpr(equals.ToArray());
+            var body = Expression.Not(GetOrExpr(equals.ToArray()));
 
             return Expression.Lambda<Func<TElement, bool>>(body, p);
         }
@@ -1292,6 +1294,8 @@ namespace Raltalio.ViewModel
                 }
                 else
                 {
+                    if (LastDisplayType == ENUMFollowBackType.Blocked)
+                        ((Raltalio.DAL.master_users_ff)FollowBackList.View.CurrentItem).is_block_follow = false;
                     ((Raltalio.DAL.master_users_ff)FollowBackList.View.CurrentItem).is_exclude_follow = true;
                 }
 
@@ -1442,6 +1446,8 @@ namespace Raltalio.ViewModel
                 }
                 else
                 {
+                    if (LastDisplayType == ENUMFollowBackType.Excluded)
+                        ((Raltalio.DAL.master_users_ff)FollowBackList.View.CurrentItem).is_exclude_follow = false;
                     ((Raltalio.DAL.master_users_ff)FollowBackList.View.CurrentItem).is_block_follow = true;
                 }
 

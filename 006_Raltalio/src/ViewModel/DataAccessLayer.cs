@@ -42,17 +42,26 @@ namespace Raltalio.ViewModel
         /// </summary>
         public void Dispose()
         {
-            // Closing commits and releases the user store first, then the application store. After
-            // this call both contexts are null, so no other member can be used until Refresh runs.
-            usere.AcceptAllChanges();
-            usere.SaveChanges();
-            usere.Dispose();
-            usere = null;
+            // Closing commits the user store first, then the application store, and releases both
+            // even when a save throws. After this call both contexts are null, so no other member
+            // can be used until Refresh runs; a second call does nothing.
+            if (usere == null) return;
+            try
+            {
+                usere.SaveChanges();
+                usere.AcceptAllChanges();
 
-            appe.AcceptAllChanges();
-            appe.SaveChanges();
-            appe.Dispose();
-            appe = null;
+                appe.SaveChanges();
+                appe.AcceptAllChanges();
+            }
+            finally
+            {
+                usere.Dispose();
+                usere = null;
+
+                appe.Dispose();
+                appe = null;
+            }
         }
 
         /// <summary>

@@ -178,11 +178,12 @@ namespace Raltalio.ViewModel
         /// </summary>
         private void ProcessSyncFF(long auth_user_id, List<SnappedId> ids)
         {
+            SQLiteConnection sqlConn = null;
             try
             {
                 string conn_string = DBOperations.GetConnectionString(Vars.DBType.SQLite);
 
-                SQLiteConnection sqlConn = new SQLiteConnection(conn_string);
+                sqlConn = new SQLiteConnection(conn_string);
 
                 sqlConn.Open();
 
@@ -357,6 +358,7 @@ namespace Raltalio.ViewModel
             }
             catch (Exception ex)
             {
+                if (sqlConn != null) sqlConn.Dispose();
                 ErrorReporting.Report("DataAccessLayerRaw->ProcessSyncFF", 0, "", ex);
                 throw ex;
             }
@@ -1039,8 +1041,7 @@ namespace Raltalio.ViewModel
 
         /// <summary>
         /// Writes the full profile and the latest post for each user in one transaction. Any
-        /// failing row, such as a time zone missing from master_timezone or a null TimeZone, ends
-        /// the loop. The exception is caught below, so the transaction is disposed without Commit
+        /// failing row ends the loop. The exception is caught below, so the transaction is disposed without Commit
         /// and none of the batch is written. The exception is reported and not passed on.
         /// </summary>
         private static void UpdateExistingTwitters(SQLiteConnection sqlConn, string conn_string, long tid_auth_user, List<TwitterUser> ids)
@@ -1077,9 +1078,10 @@ namespace Raltalio.ViewModel
                                         sqlQuery.Parameters["@profile_image_url"].Value = id.ProfileImageUrl;
                                         sqlQuery.Parameters["@is_protected"].Value = id.IsProtected;
                                         sqlQuery.Parameters["@is_verified"].Value = id.IsVerified;
-                                        // Time zone names are trimmed before lookup. The indexer
-                                        // throws when the name is not a key.
-                                        sqlQuery.Parameters["@tzone"].Value = timezones[id.TimeZone.Trim()];
+                                        // Time zone names are trimmed before lookup. A user with no
+                                        // time zone, or one not in master_timezone, gets NULL.
+                                        byte tzone;
+                                        sqlQuery.Parameters["@tzone"].Value = timezones.TryGetValue((id.TimeZone ?? "").Trim(), out tzone) ? (object)tzone : DBNull.Value;
 
                                         // A user with no latest post gets all status columns set
                                         // to NULL, replacing any post stored earlier.
@@ -1148,7 +1150,7 @@ namespace Raltalio.ViewModel
                 string query = "Select * from master_timezone";
                 using (SQLiteCommand sqlQuery = new SQLiteCommand(query, sqlConn))
                 {
-                    SQLiteDataReader drd = sqlQuery.ExecuteReader();
+                    using SQLiteDataReader drd = sqlQuery.ExecuteReader();
                     while (drd.Read())
                     {
                         timezones.Add((string)drd["name"], (byte)drd["tzone_id"]);

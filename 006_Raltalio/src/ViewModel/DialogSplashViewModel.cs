@@ -328,7 +328,7 @@ namespace Raltalio.ViewModel
                                 {
                                     if (ver_split[0] == assemblyVersion.Major.ToString() && ver_split[1] == "x")
                                     {
-                                        uri_verpr = node.InnerText.Trim().ToLower();
+                                        uri_verpr = node.InnerText.Trim();
                                     }
                                 }
                             }
@@ -342,7 +342,7 @@ namespace Raltalio.ViewModel
                                 {
                                     if (ver_split[0] == assemblyVersion.Major.ToString() && ver_split[1] == "x")
                                     {
-                                        uri_verp = node.InnerText.Trim().ToLower();
+                                        uri_verp = node.InnerText.Trim();
                                     }
                                 }
                             }
@@ -355,14 +355,14 @@ namespace Raltalio.ViewModel
                         {
                             if (is_bleeding && node.Attributes["ver"].InnerText == assemblyVersion.ToString())
                             {
-                                uri_priv = node.InnerText.Trim().ToLower();
+                                uri_priv = node.InnerText.Trim();
                             }
                         }
                         else if (node.Attributes["access"].InnerText.ToLower() == "public")
                         {
                             if (!is_bleeding && node.Attributes["ver"].InnerText == assemblyVersion.ToString())
                             {
-                                uri_pub = node.InnerText.Trim().ToLower();
+                                uri_pub = node.InnerText.Trim();
                             }
                         }
                     }
@@ -437,8 +437,7 @@ namespace Raltalio.ViewModel
 
                                         if (System.IO.File.Exists(fipath))
                                         {
-                                            Assembly aD = Assembly.LoadFile(fipath);
-                                            FileVersionInfo vi = FileVersionInfo.GetVersionInfo(aD.Location);
+                                            FileVersionInfo vi = FileVersionInfo.GetVersionInfo(fipath);
                                             Version avD = new Version(vi.FileVersion);
                                             if (avD.CompareTo(new Version(filever)) < 0)
                                             {
@@ -475,7 +474,7 @@ namespace Raltalio.ViewModel
                                                     break;
                                                 }
                                                 Log.EnumLogType lT;
-                                                if (Enum.IsDefined(typeof(Log.EnumLogType), detail.Attributes["type"].InnerText.Trim()))
+                                                if (Array.Exists(Enum.GetNames(typeof(Log.EnumLogType)), n => n.Equals(detail.Attributes["type"].InnerText.Trim(), StringComparison.OrdinalIgnoreCase)))
                                                 {
                                                     lT = (Log.EnumLogType)Enum.Parse(typeof(Log.EnumLogType), detail.Attributes["type"].InnerText.Trim(), true);
                                                 }
@@ -512,7 +511,8 @@ namespace Raltalio.ViewModel
                         }
                     };
                     tp.Start();
-                    Application.Current.Shutdown();
+                    // This runs on the worker thread, so the shutdown goes through the UI thread.
+                    Application.Current.Dispatcher.Invoke(new Action(() => Application.Current.Shutdown()));
                 }
                 else
                 {

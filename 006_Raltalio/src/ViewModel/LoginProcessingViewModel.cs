@@ -191,6 +191,10 @@ namespace Raltalio.ViewModel
                 {
                     ErrorReporting.Report("LoginProcessingVM->_tModelContext_SyncCompleted", 0, "", e);
                 }
+                // The login ends as failed, so the view leaves the loading screen.
+                _tModelContext.SyncProgress -= new RaltalioModel.SyncProgressHandler(_tModelContext_SyncProgress);
+                if (this.OnLoginFailed != null)
+                    this.OnLoginFailed.Invoke(false);
             }
         }
     }

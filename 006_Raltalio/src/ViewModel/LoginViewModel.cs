@@ -49,7 +49,7 @@ namespace Raltalio.ViewModel
                 this.SignInCommand = null;
 
                 this.RefreshCommand.Dispose();
-                this.SignInCommand = null;
+                this.RefreshCommand = null;
 
                 // Runs after all references are dropped, so the freed objects can be collected.
                 Memory.FlushMemory();

@@ -448,8 +448,8 @@ namespace Raltalio.ViewModel
             }
             else
             {
-                // Uses _tModelContext, so it assumes a model was built before the failure.
-                ErrorReporting.Report(("MainContentVM->" + func_name + "->ErrorHandler"), _tModelContext.OAuthCredentials.tUserId, _tModelContext.OAuthCredentials.tUserScreenName, ex);
+                // Reports the model's user when a model was built before the failure, else none.
+                ErrorReporting.Report(("MainContentVM->" + func_name + "->ErrorHandler"), _tModelContext == null ? 0 : _tModelContext.OAuthCredentials.tUserId, _tModelContext == null ? "" : _tModelContext.OAuthCredentials.tUserScreenName, ex);
             }
         }
     }

@@ -18,11 +18,11 @@ namespace Raltalio.ViewModel
 
         public ObservableCollectionEx(IEnumerable<T> collection)
             : base(collection)
-        { }
+        { Subscribe(this); }
 
         public ObservableCollectionEx(List<T> collection)
             : base(collection)
-        { }
+        { Subscribe(this); }
 
 
         protected override void OnCollectionChanged(NotifyCollectionChangedEventArgs e)

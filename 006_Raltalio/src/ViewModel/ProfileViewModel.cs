@@ -82,7 +82,7 @@ namespace Raltalio.ViewModel
                 Uri uri;
                 // Only absolute http and https links are opened, so other schemes and relative
                 // links are ignored.
-                if (hlink.NavigateUri != null && TryGetWebUri(hlink.NavigateUri.AbsoluteUri.Trim(), out uri))
+                if (hlink.NavigateUri != null && TryGetWebUri(hlink.NavigateUri.OriginalString.Trim(), out uri))
                     Process.Start(uri.AbsoluteUri);
             }
         }
@@ -102,8 +102,8 @@ namespace Raltalio.ViewModel
 
         private void BrowseUrl()
         {
-            // A profile with a null url throws on Trim.
-            if (this.Profile != null && !String.IsNullOrEmpty(this.Profile.url.Trim()))
+            // A profile with no url does nothing.
+            if (this.Profile != null && !String.IsNullOrWhiteSpace(this.Profile.url))
             {
                 Uri uri;
                 if (TryGetWebUri(this.Profile.url.Trim(), out uri))
