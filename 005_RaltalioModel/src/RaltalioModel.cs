@@ -133,8 +133,6 @@ namespace Raltalio.Model
                 // A second Sync while one is running is ignored, so the buffers of the running
                 // sync are not reset halfway through.
                 if (!IsSyncInProgress) {
-                    tmpFollowings = new List<long>();
-                    tmpFollowers = new List<long>();
                     _tUser = new RaltalioServiceRef.TwitterUser();
                     syncProcess = new SyncLoadingProcess(false);
                     syncStatus = new SyncProgressStatus(false);
