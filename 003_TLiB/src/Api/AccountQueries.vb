@@ -9,7 +9,7 @@ Friend Class AccountQueries
     Friend Shared Function GetCurrentAccount(ByVal cred As IOAuthCredentials) As TwitterResponse
         Try
             Dim response As TwitterResponse
-            Dim url As String = ApiClient.BaseEndpoints.Url
+            Dim url As String = ApiClient.HelpTest.Url
             response = ApiClient.Fetch(url)
             Return response
         Catch ex As Exception

@@ -9,7 +9,7 @@ Friend Class ApiClient
     ''' In Visual Basic, each name before an As clause takes that clause's type, so every field here
     ''' is a RequestArgs. These fields are Shared, so all code using ApiClient sees the same values.
     ''' </summary>
-    Friend Shared BlockedUsers, BlockedUserIds, CreateBlock, DestroyBlock, DirectMessages As RequestArgs, DestroyDirectMessage, NewDirectMessage, SentDirectMessages, CreateFavorite As RequestArgs, DestroyFavorite, Favorites, FriendshipShow, UserLists As RequestArgs, ListMembers, ListMember, ListMemberships, ListStatuses As RequestArgs
+    Friend Shared BlockedUsers, BlockedUserIds, CreateBlock, DestroyBlock, DirectMessages As RequestArgs, DestroyDirectMessage, NewDirectMessage, UsersLookup, UsersShow As RequestArgs, DestroyFavorite, Favorites, FriendshipShow, UserLists As RequestArgs, ListMembers, ListMember, ListMemberships, ListStatuses As RequestArgs
 
     Private Const BlockingUrl As String = "http://api.twitter.com/1/blocks/blocking.xml"
     Private Const BlockingIdsUrl As String = "http://api.twitter.com/1/blocks/blocking/ids.xml"
@@ -52,28 +52,28 @@ Friend Class ApiClient
     Private Const TrendsWeeklyUrl As String = "http://search.twitter.com/trends/weekly.json"
     Private Const UserSearchUrl As String = "http://api.twitter.com/1/users/search.xml"
 
-    Friend Shared BaseEndpoints, AccessTokenUrls, ProfileColorUrls, ProfileUpdateUrls, UserUrls, RequestTokenUrls, SearchEndpoints, AccountEndpoints, TimelineEndpoints, ListEndpoints, FollowerEndpoints, ScreenNameFollowerEndpoints, FriendEndpoints, FriendIdEndpoints As RequestArgs
+    Friend Shared HelpTest, VerifyCredentials, UpdateProfileColors, UpdateProfile, UpdateProfileData, RequestToken, UpdateStatus, HelpConfiguration, HomeTimeline, UserTimeline, FriendIds, FollowerIds, CreateFriendship, DestroyFriendship As RequestArgs
 
     ''' <summary>
     ''' Each Url is the address of the job its callers serve; the callers append only the query.
     ''' </summary>
     Shared Sub New()
-        BaseEndpoints = New RequestArgs("http://api.twitter.com/1/help/test.json", Method.GET, AuthMode.None, False)
-        AccessTokenUrls = New RequestArgs("http://api.twitter.com/1/account/verify_credentials.xml", Method.GET, AuthMode.OAuth, True)
-        ProfileColorUrls = New RequestArgs("http://api.twitter.com/1/account/update_profile_colors.xml", Method.POST, AuthMode.OAuth, True)
-        ProfileUpdateUrls = New RequestArgs("http://api.twitter.com/1/account/update_profile.xml", Method.POST, AuthMode.OAuth, True)
-        UserUrls = New RequestArgs("http://api.twitter.com/1/account/update_profile.xml", Method.POST, AuthMode.OAuth, True)
-        RequestTokenUrls = New RequestArgs("https://twitter.com/oauth/request_token", Method.GET, AuthMode.OAuth, True)
-        SearchEndpoints = New RequestArgs("http://api.twitter.com/1/statuses/update.xml", Method.POST, AuthMode.OAuth, True)
-        AccountEndpoints = New RequestArgs("http://api.twitter.com/1/help/configuration.xml", Method.GET, AuthMode.OAuth, True)
-        TimelineEndpoints = New RequestArgs("http://api.twitter.com/1/statuses/home_timeline.xml", Method.GET, AuthMode.OAuth, True)
-        ListEndpoints = New RequestArgs("http://api.twitter.com/1/statuses/user_timeline.xml", Method.GET, AuthMode.OAuth, True)
-        FollowerEndpoints = New RequestArgs("http://api.twitter.com/1/friends/ids.xml", Method.GET, AuthMode.OAuth, True)
-        ScreenNameFollowerEndpoints = New RequestArgs("http://api.twitter.com/1/followers/ids.xml", Method.GET, AuthMode.OAuth, True)
-        FriendEndpoints = New RequestArgs("http://api.twitter.com/1/friendships/create.xml", Method.POST, AuthMode.OAuth, True)
-        FriendIdEndpoints = New RequestArgs("http://api.twitter.com/1/friendships/destroy.xml", Method.POST, AuthMode.OAuth, True)
-        SentDirectMessages = New RequestArgs("http://api.twitter.com/1/users/lookup.xml", Method.GET, AuthMode.OAuth, True)
-        CreateFavorite = New RequestArgs("http://api.twitter.com/1/users/show.xml", Method.GET, AuthMode.OAuth, True)
+        HelpTest = New RequestArgs("http://api.twitter.com/1/help/test.json", Method.GET, AuthMode.None, False)
+        VerifyCredentials = New RequestArgs("http://api.twitter.com/1/account/verify_credentials.xml", Method.GET, AuthMode.OAuth, True)
+        UpdateProfileColors = New RequestArgs("http://api.twitter.com/1/account/update_profile_colors.xml", Method.POST, AuthMode.OAuth, True)
+        UpdateProfile = New RequestArgs("http://api.twitter.com/1/account/update_profile.xml", Method.POST, AuthMode.OAuth, True)
+        UpdateProfileData = New RequestArgs("http://api.twitter.com/1/account/update_profile.xml", Method.POST, AuthMode.OAuth, True)
+        RequestToken = New RequestArgs("https://twitter.com/oauth/request_token", Method.GET, AuthMode.OAuth, True)
+        UpdateStatus = New RequestArgs("http://api.twitter.com/1/statuses/update.xml", Method.POST, AuthMode.OAuth, True)
+        HelpConfiguration = New RequestArgs("http://api.twitter.com/1/help/configuration.xml", Method.GET, AuthMode.OAuth, True)
+        HomeTimeline = New RequestArgs("http://api.twitter.com/1/statuses/home_timeline.xml", Method.GET, AuthMode.OAuth, True)
+        UserTimeline = New RequestArgs("http://api.twitter.com/1/statuses/user_timeline.xml", Method.GET, AuthMode.OAuth, True)
+        FriendIds = New RequestArgs("http://api.twitter.com/1/friends/ids.xml", Method.GET, AuthMode.OAuth, True)
+        FollowerIds = New RequestArgs("http://api.twitter.com/1/followers/ids.xml", Method.GET, AuthMode.OAuth, True)
+        CreateFriendship = New RequestArgs("http://api.twitter.com/1/friendships/create.xml", Method.POST, AuthMode.OAuth, True)
+        DestroyFriendship = New RequestArgs("http://api.twitter.com/1/friendships/destroy.xml", Method.POST, AuthMode.OAuth, True)
+        UsersLookup = New RequestArgs("http://api.twitter.com/1/users/lookup.xml", Method.GET, AuthMode.OAuth, True)
+        UsersShow = New RequestArgs("http://api.twitter.com/1/users/show.xml", Method.GET, AuthMode.OAuth, True)
     End Sub
 
     Friend Shared Function Fetch(ByVal url As String) As TwitterResponse

@@ -16,8 +16,8 @@ Friend Class CursoredUserQueries
             Dim response As TwitterResponse
             ' The suffix takes the ID as {0} and the cursor as {1}. The cursor, "-1" by default,
             ' is inserted unchanged.
-            Dim url As String = String.Format(ApiClient.FollowerEndpoints.Url & StringTable.ReadPackedString(4889), userId, cursor)
-            response = ApiClient.FetchAuthorized(url, ApiClient.FollowerEndpoints.HttpMethod, cred, "")
+            Dim url As String = String.Format(ApiClient.FriendIds.Url & StringTable.ReadPackedString(4889), userId, cursor)
+            response = ApiClient.FetchAuthorized(url, ApiClient.FriendIds.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             ' Any failure while building or fetching reaches the caller, and no response is
@@ -29,8 +29,8 @@ Friend Class CursoredUserQueries
     Friend Shared Function GetFollowerIds(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
             Dim response As TwitterResponse
-            Dim url As String = String.Format(ApiClient.FollowerEndpoints.Url & StringTable.ReadPackedString(4936), screenName, cursor)
-            response = ApiClient.FetchAuthorized(url, ApiClient.FollowerEndpoints.HttpMethod, cred, "")
+            Dim url As String = String.Format(ApiClient.FriendIds.Url & StringTable.ReadPackedString(4936), screenName, cursor)
+            response = ApiClient.FetchAuthorized(url, ApiClient.FriendIds.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
@@ -40,8 +40,8 @@ Friend Class CursoredUserQueries
     Friend Shared Function GetFriendIds(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
             Dim response As TwitterResponse
-            Dim url As String = String.Format(ApiClient.ScreenNameFollowerEndpoints.Url & StringTable.ReadPackedString(4889), userId, cursor)
-            response = ApiClient.FetchAuthorized(url, ApiClient.ScreenNameFollowerEndpoints.HttpMethod, cred, "")
+            Dim url As String = String.Format(ApiClient.FollowerIds.Url & StringTable.ReadPackedString(4889), userId, cursor)
+            response = ApiClient.FetchAuthorized(url, ApiClient.FollowerIds.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
@@ -51,8 +51,8 @@ Friend Class CursoredUserQueries
     Friend Shared Function GetFriendIds(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
             Dim response As TwitterResponse
-            Dim url As String = String.Format(ApiClient.ScreenNameFollowerEndpoints.Url & StringTable.ReadPackedString(4936), screenName, cursor)
-            response = ApiClient.FetchAuthorized(url, ApiClient.ScreenNameFollowerEndpoints.HttpMethod, cred, "")
+            Dim url As String = String.Format(ApiClient.FollowerIds.Url & StringTable.ReadPackedString(4936), screenName, cursor)
+            response = ApiClient.FetchAuthorized(url, ApiClient.FollowerIds.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
@@ -65,16 +65,16 @@ Friend Class CursoredUserQueries
             Dim url As String
             ' skipStatus picks between two suffixes that each take only the ID.
             If skipStatus Then
-                url = String.Format(ApiClient.FriendEndpoints.Url & StringTable.ReadPackedString(4991), userId)
+                url = String.Format(ApiClient.CreateFriendship.Url & StringTable.ReadPackedString(4991), userId)
             Else
-                url = String.Format(ApiClient.FriendEndpoints.Url & StringTable.ReadPackedString(5040), userId)
+                url = String.Format(ApiClient.CreateFriendship.Url & StringTable.ReadPackedString(5040), userId)
             End If
             If includeEntities Then
                 ' The entities suffix is added after the status choice, so when present it always
                 ' ends the address.
                 url = String.Format(url & StringTable.ReadPackedString(5065))
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.FriendEndpoints.HttpMethod, cred, "")
+            response = ApiClient.FetchAuthorized(url, ApiClient.CreateFriendship.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
@@ -86,16 +86,16 @@ Friend Class CursoredUserQueries
             Dim response As TwitterResponse
             Dim url As String
             If skipStatus Then
-                url = String.Format(ApiClient.FriendEndpoints.Url & StringTable.ReadPackedString(5110), screenName)
+                url = String.Format(ApiClient.CreateFriendship.Url & StringTable.ReadPackedString(5110), screenName)
             Else
-                url = String.Format(ApiClient.FriendEndpoints.Url & StringTable.ReadPackedString(5167), screenName)
+                url = String.Format(ApiClient.CreateFriendship.Url & StringTable.ReadPackedString(5167), screenName)
             End If
             If includeEntities Then
                 ' This Format call has no arguments but still parses the whole string, so a brace
                 ' in screenName, already inserted above, throws FormatException.
                 url = String.Format(url & StringTable.ReadPackedString(5065))
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.FriendEndpoints.HttpMethod, cred, "")
+            response = ApiClient.FetchAuthorized(url, ApiClient.CreateFriendship.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
@@ -107,11 +107,11 @@ Friend Class CursoredUserQueries
             Dim response As TwitterResponse
             ' This uses the same suffix as the follower query without skipStatus. This overload
             ' has no skipStatus option.
-            Dim url As String = String.Format(ApiClient.FriendIdEndpoints.Url & StringTable.ReadPackedString(5040), userId)
+            Dim url As String = String.Format(ApiClient.DestroyFriendship.Url & StringTable.ReadPackedString(5040), userId)
             If includeEntities Then
                 url = String.Format(url & StringTable.ReadPackedString(5065))
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.FriendIdEndpoints.HttpMethod, cred, "")
+            response = ApiClient.FetchAuthorized(url, ApiClient.DestroyFriendship.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
@@ -123,14 +123,14 @@ Friend Class CursoredUserQueries
             Dim response As TwitterResponse
             Dim url As String
             If skipStatus Then
-                url = String.Format(ApiClient.FriendIdEndpoints.Url & StringTable.ReadPackedString(5110), screenName)
+                url = String.Format(ApiClient.DestroyFriendship.Url & StringTable.ReadPackedString(5110), screenName)
             Else
-                url = String.Format(ApiClient.FriendIdEndpoints.Url & StringTable.ReadPackedString(5167), screenName)
+                url = String.Format(ApiClient.DestroyFriendship.Url & StringTable.ReadPackedString(5167), screenName)
             End If
             If includeEntities Then
                 url = String.Format(url & StringTable.ReadPackedString(5065))
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.FriendIdEndpoints.HttpMethod, cred, "")
+            response = ApiClient.FetchAuthorized(url, ApiClient.DestroyFriendship.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex

@@ -19,12 +19,12 @@ Friend Class LookupRequests
                     ' search_calls fills {0} of the packed format string. Screen-name lookups
                     ' share suffix 5167 with ShowUser(screen_name). Id lookups share 5040 with
                     ' ShowUser(user_id).
-                    get_call = String.Format(ApiClient.SentDirectMessages.Url + StringTable.ReadPackedString(5167), search_calls)
+                    get_call = String.Format(ApiClient.UsersLookup.Url + StringTable.ReadPackedString(5167), search_calls)
                 Case TLiB.LookupType.UserIds
-                    get_call = String.Format(ApiClient.SentDirectMessages.Url + StringTable.ReadPackedString(5040), search_calls)
+                    get_call = String.Format(ApiClient.UsersLookup.Url + StringTable.ReadPackedString(5040), search_calls)
             End Select
 
-            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.SentDirectMessages.HttpMethod, OAuthCred, "")
+            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.UsersLookup.HttpMethod, OAuthCred, "")
             Return result
         Catch ex As Exception
             Throw ex
@@ -33,8 +33,8 @@ Friend Class LookupRequests
 
     Friend Shared Function ShowUser(ByVal OAuthCred As TLiB.IOAuthCredentials, ByVal screen_name As String) As TwitterResponse
         Try
-            Dim get_call = String.Format(ApiClient.CreateFavorite.Url + StringTable.ReadPackedString(5167), screen_name)
-            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.CreateFavorite.HttpMethod, OAuthCred, "")
+            Dim get_call = String.Format(ApiClient.UsersShow.Url + StringTable.ReadPackedString(5167), screen_name)
+            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.UsersShow.HttpMethod, OAuthCred, "")
             Return result
         Catch ex As Exception
             Throw ex
@@ -43,8 +43,8 @@ Friend Class LookupRequests
 
     Friend Shared Function ShowUser(ByVal OAuthCred As TLiB.IOAuthCredentials, ByVal user_id As Long) As TwitterResponse
         Try
-            Dim get_call = String.Format(ApiClient.CreateFavorite.Url + StringTable.ReadPackedString(5040), user_id)
-            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.CreateFavorite.HttpMethod, OAuthCred, "")
+            Dim get_call = String.Format(ApiClient.UsersShow.Url + StringTable.ReadPackedString(5040), user_id)
+            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.UsersShow.HttpMethod, OAuthCred, "")
             Return result
         Catch ex As Exception
             Throw ex

@@ -13,9 +13,9 @@ Friend Class OAuthRequests
     Friend Shared Function SendRequestTokenRequest(ByVal oCredentials As IOAuthCredentials) As TwitterResponse
         Try
 
-            Dim sUrl As String = ApiClient.RequestTokenUrls.Url
+            Dim sUrl As String = ApiClient.RequestToken.Url
             ' No input data goes with a token request, so an empty string is passed.
-            Return ApiClient.FetchAuthorized(ApiClient.RequestTokenUrls.Url, ApiClient.RequestTokenUrls.HttpMethod, oCredentials, "")
+            Return ApiClient.FetchAuthorized(ApiClient.RequestToken.Url, ApiClient.RequestToken.HttpMethod, oCredentials, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -24,8 +24,8 @@ Friend Class OAuthRequests
     Friend Shared Function SendAccessTokenRequest(ByVal oCredentials As IOAuthCredentials) As TwitterResponse
         Try
 
-            Dim sUrl As String = ApiClient.AccessTokenUrls.Url
-            Return ApiClient.FetchAuthorized(sUrl, ApiClient.AccessTokenUrls.HttpMethod, oCredentials, "")
+            Dim sUrl As String = ApiClient.VerifyCredentials.Url
+            Return ApiClient.FetchAuthorized(sUrl, ApiClient.VerifyCredentials.HttpMethod, oCredentials, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -42,10 +42,10 @@ Friend Class OAuthRequests
             ' The format string appended here needs five placeholders, filled in the order
             ' background, text, link, sidebar fill and sidebar border. Changing the argument order
             ' on the next line sends each colour to the wrong field.
-            Dim sUrl As String = ApiClient.ProfileColorUrls.Url & StringTable.ReadPackedString(2812)
+            Dim sUrl As String = ApiClient.UpdateProfileColors.Url & StringTable.ReadPackedString(2812)
             sUrl = String.Format(sUrl, TLiB.Utils.Colors.GetHexColorFromMediaColor(oBackgroundColor, False), TLiB.Utils.Colors.GetHexColorFromMediaColor(oTextColor, False), TLiB.Utils.Colors.GetHexColorFromMediaColor(oLinkColor, False), TLiB.Utils.Colors.GetHexColorFromMediaColor(oSidebarFillColor, False), TLiB.Utils.Colors.GetHexColorFromMediaColor(oSidebarBorderColor, False))
             ' All values travel in the query string, so the input data is empty.
-            Return ApiClient.FetchAuthorized(sUrl, ApiClient.ProfileColorUrls.HttpMethod, oCredentials, "")
+            Return ApiClient.FetchAuthorized(sUrl, ApiClient.UpdateProfileColors.HttpMethod, oCredentials, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -54,9 +54,9 @@ Friend Class OAuthRequests
     Friend Shared Function SendAuthorizedRequest(ByVal oCredentials As IOAuthCredentials, ByVal sInputData As String) As TwitterResponse
         Try
 
-            Dim sUrl As String = ApiClient.UserUrls.Url
+            Dim sUrl As String = ApiClient.UpdateProfileData.Url
             ' sInputData is handed to FetchAuthorized unchanged, as the request's input data.
-            Return ApiClient.FetchAuthorized(sUrl, ApiClient.UserUrls.HttpMethod, oCredentials, sInputData)
+            Return ApiClient.FetchAuthorized(sUrl, ApiClient.UpdateProfileData.HttpMethod, oCredentials, sInputData)
         Catch ex As Exception
             Throw ex
         End Try
@@ -65,11 +65,11 @@ Friend Class OAuthRequests
     Friend Shared Function SendSignedRequest(ByVal oCredentials As IOAuthCredentials, ByVal sParameter1 As String, ByVal sParameter2 As String, ByVal sParameter3 As String, ByVal sParameter4 As String) As TwitterResponse
         Try
 
-            Dim sUrl As String = ApiClient.ProfileUpdateUrls.Url & StringTable.ReadPackedString(3092)
+            Dim sUrl As String = ApiClient.UpdateProfile.Url & StringTable.ReadPackedString(3092)
             ' Only parameters two to four are URL-encoded. sParameter1 goes into the URL as given,
             ' so it must already be URL-safe.
             sUrl = String.Format(sUrl, sParameter1, HttpUtility.UrlEncode(sParameter2), HttpUtility.UrlEncode(sParameter3), HttpUtility.UrlEncode(sParameter4))
-            Return ApiClient.FetchAuthorized(sUrl, ApiClient.UserUrls.HttpMethod, oCredentials, "")
+            Return ApiClient.FetchAuthorized(sUrl, ApiClient.UpdateProfileData.HttpMethod, oCredentials, "")
         Catch ex As Exception
             Throw ex
         End Try

@@ -12,11 +12,11 @@ Friend Class SearchQueries
             If page <> "" Then
                 ' The query is URL-encoded, so "red car" becomes "red+car" and an & cannot split
                 ' it into another parameter. page is inserted as given.
-                url = String.Format(ApiClient.SearchEndpoints.Url & StringTable.ReadPackedString(5200), HttpUtility.UrlEncode(query), page)
+                url = String.Format(ApiClient.UpdateStatus.Url & StringTable.ReadPackedString(5200), HttpUtility.UrlEncode(query), page)
             Else
-                url = String.Format(ApiClient.SearchEndpoints.Url & StringTable.ReadPackedString(5275), HttpUtility.UrlEncode(query))
+                url = String.Format(ApiClient.UpdateStatus.Url & StringTable.ReadPackedString(5275), HttpUtility.UrlEncode(query))
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.SearchEndpoints.HttpMethod, cred, "")
+            response = ApiClient.FetchAuthorized(url, ApiClient.UpdateStatus.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
@@ -27,8 +27,8 @@ Friend Class SearchQueries
         Try
             Dim response As TwitterResponse
             ' The configuration Url is used as is, with no query added.
-            Dim url As String = ApiClient.AccountEndpoints.Url
-            response = ApiClient.FetchAuthorized(url, ApiClient.AccountEndpoints.HttpMethod, cred, "")
+            Dim url As String = ApiClient.HelpConfiguration.Url
+            response = ApiClient.FetchAuthorized(url, ApiClient.HelpConfiguration.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
@@ -50,7 +50,7 @@ Friend Class SearchQueries
                 count = 20
             End If
             Dim response As TwitterResponse
-            Dim url As String = String.Format(ApiClient.TimelineEndpoints.Url & StringTable.ReadPackedString(5298), count)
+            Dim url As String = String.Format(ApiClient.HomeTimeline.Url & StringTable.ReadPackedString(5298), count)
             ' sinceId, maxId and page are appended in that order, each only when non-empty. Each
             ' step re-parses the whole url as a format string, so it must hold no literal braces.
             If sinceId <> "" Then
@@ -62,7 +62,7 @@ Friend Class SearchQueries
             If page <> "" Then
                 url = String.Format(url & StringTable.ReadPackedString(5369), page)
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.TimelineEndpoints.HttpMethod, cred, "")
+            response = ApiClient.FetchAuthorized(url, ApiClient.HomeTimeline.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
@@ -82,7 +82,7 @@ Friend Class SearchQueries
             Dim response As TwitterResponse
             ' The suffix takes screenName as {0} and count as {1}. A brace in screenName makes any
             ' later append throw FormatException.
-            Dim url As String = String.Format(ApiClient.ListEndpoints.Url & StringTable.ReadPackedString(5388), screenName, count)
+            Dim url As String = String.Format(ApiClient.UserTimeline.Url & StringTable.ReadPackedString(5388), screenName, count)
             If sinceId <> "" Then
                 url = String.Format(url & StringTable.ReadPackedString(5319), sinceId)
             End If
@@ -92,7 +92,7 @@ Friend Class SearchQueries
             If page <> "" Then
                 url = String.Format(url & StringTable.ReadPackedString(5369), page)
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.ListEndpoints.HttpMethod, cred, "")
+            response = ApiClient.FetchAuthorized(url, ApiClient.UserTimeline.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
@@ -108,7 +108,7 @@ Friend Class SearchQueries
                 count = 1
             End If
             Dim response As TwitterResponse
-            Dim url As String = String.Format(ApiClient.ListEndpoints.Url & StringTable.ReadPackedString(5441), userId, count)
+            Dim url As String = String.Format(ApiClient.UserTimeline.Url & StringTable.ReadPackedString(5441), userId, count)
             If sinceId <> "" Then
                 url = String.Format(url & StringTable.ReadPackedString(5319), sinceId)
             End If
@@ -118,7 +118,7 @@ Friend Class SearchQueries
             If page <> "" Then
                 url = String.Format(url & StringTable.ReadPackedString(5369), page)
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.ListEndpoints.HttpMethod, cred, "")
+            response = ApiClient.FetchAuthorized(url, ApiClient.UserTimeline.HttpMethod, cred, "")
             Return response
         Catch ex As Exception
             Throw ex
