@@ -6,7 +6,7 @@ Friend Class AccountQueries
     ''' <summary>
     ''' Sent through Fetch with no OAuth credentials, to the base endpoint Url as is.
     ''' </summary>
-    Friend Shared Function GetCurrentAccount(ByVal cred As IOAuthCredentials) As TwitterResponse
+    Friend Shared Function SendTestRequest(ByVal cred As IOAuthCredentials) As TwitterResponse
         Try
             Dim response As TwitterResponse
             Dim url As String = ApiClient.HelpTest.Url

@@ -11,7 +11,7 @@ Friend Class CursoredUserQueries
     ''' The Long and String overloads are chosen by argument type, so an ID held in a String goes to
     ''' the screen-name version.
     ''' </summary>
-    Friend Shared Function GetFollowerIds(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal cursor As String = "-1") As TwitterResponse
+    Friend Shared Function GetFriendIds(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
             Dim response As TwitterResponse
             ' The suffix takes the ID as {0} and the cursor as {1}. The cursor, "-1" by default,
@@ -26,7 +26,7 @@ Friend Class CursoredUserQueries
         End Try
     End Function
 
-    Friend Shared Function GetFollowerIds(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal cursor As String = "-1") As TwitterResponse
+    Friend Shared Function GetFriendIds(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
             Dim response As TwitterResponse
             Dim url As String = String.Format(ApiClient.FriendIds.Url & StringTable.ReadPackedString(4936), screenName, cursor)
@@ -37,7 +37,7 @@ Friend Class CursoredUserQueries
         End Try
     End Function
 
-    Friend Shared Function GetFriendIds(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal cursor As String = "-1") As TwitterResponse
+    Friend Shared Function GetFollowerIds(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
             Dim response As TwitterResponse
             Dim url As String = String.Format(ApiClient.FollowerIds.Url & StringTable.ReadPackedString(4889), userId, cursor)
@@ -48,7 +48,7 @@ Friend Class CursoredUserQueries
         End Try
     End Function
 
-    Friend Shared Function GetFriendIds(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal cursor As String = "-1") As TwitterResponse
+    Friend Shared Function GetFollowerIds(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
             Dim response As TwitterResponse
             Dim url As String = String.Format(ApiClient.FollowerIds.Url & StringTable.ReadPackedString(4936), screenName, cursor)
@@ -59,18 +59,18 @@ Friend Class CursoredUserQueries
         End Try
     End Function
 
-    Friend Shared Function GetFollowers(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal skipStatus As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
+    Friend Shared Function CreateFriendship(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal notification As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
         Try
             Dim response As TwitterResponse
             Dim url As String
-            ' skipStatus picks between two suffixes that each take only the ID.
-            If skipStatus Then
+            ' notification picks between two suffixes that each take only the ID.
+            If notification Then
                 url = String.Format(ApiClient.CreateFriendship.Url & StringTable.ReadPackedString(4991), userId)
             Else
                 url = String.Format(ApiClient.CreateFriendship.Url & StringTable.ReadPackedString(5040), userId)
             End If
             If includeEntities Then
-                ' The entities suffix is added after the status choice, so when present it always
+                ' The entities suffix is added after the notification choice, so when present it always
                 ' ends the address.
                 url = String.Format(url & StringTable.ReadPackedString(5065))
             End If
@@ -81,11 +81,11 @@ Friend Class CursoredUserQueries
         End Try
     End Function
 
-    Friend Shared Function GetFollowers(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal skipStatus As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
+    Friend Shared Function CreateFriendship(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal notification As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
         Try
             Dim response As TwitterResponse
             Dim url As String
-            If skipStatus Then
+            If notification Then
                 url = String.Format(ApiClient.CreateFriendship.Url & StringTable.ReadPackedString(5110), screenName)
             Else
                 url = String.Format(ApiClient.CreateFriendship.Url & StringTable.ReadPackedString(5167), screenName)
@@ -102,11 +102,11 @@ Friend Class CursoredUserQueries
         End Try
     End Function
 
-    Friend Shared Function GetFriends(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
+    Friend Shared Function DestroyFriendship(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
         Try
             Dim response As TwitterResponse
-            ' This uses the same suffix as the follower query without skipStatus. This overload
-            ' has no skipStatus option.
+            ' This uses the same suffix as CreateFriendship without notification. This overload
+            ' has no notification option.
             Dim url As String = String.Format(ApiClient.DestroyFriendship.Url & StringTable.ReadPackedString(5040), userId)
             If includeEntities Then
                 url = String.Format(url & StringTable.ReadPackedString(5065))
@@ -118,11 +118,11 @@ Friend Class CursoredUserQueries
         End Try
     End Function
 
-    Friend Shared Function GetFriends(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal skipStatus As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
+    Friend Shared Function DestroyFriendship(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal notification As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
         Try
             Dim response As TwitterResponse
             Dim url As String
-            If skipStatus Then
+            If notification Then
                 url = String.Format(ApiClient.DestroyFriendship.Url & StringTable.ReadPackedString(5110), screenName)
             Else
                 url = String.Format(ApiClient.DestroyFriendship.Url & StringTable.ReadPackedString(5167), screenName)

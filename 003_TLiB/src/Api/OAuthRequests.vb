@@ -21,7 +21,7 @@ Friend Class OAuthRequests
         End Try
     End Function
 
-    Friend Shared Function SendAccessTokenRequest(ByVal oCredentials As IOAuthCredentials) As TwitterResponse
+    Friend Shared Function SendVerifyCredentialsRequest(ByVal oCredentials As IOAuthCredentials) As TwitterResponse
         Try
 
             Dim sUrl As String = ApiClient.VerifyCredentials.Url
@@ -62,7 +62,7 @@ Friend Class OAuthRequests
         End Try
     End Function
 
-    Friend Shared Function SendSignedRequest(ByVal oCredentials As IOAuthCredentials, ByVal sParameter1 As String, ByVal sParameter2 As String, ByVal sParameter3 As String, ByVal sParameter4 As String) As TwitterResponse
+    Friend Shared Function SendUpdateProfileRequest(ByVal oCredentials As IOAuthCredentials, ByVal sParameter1 As String, ByVal sParameter2 As String, ByVal sParameter3 As String, ByVal sParameter4 As String) As TwitterResponse
         Try
 
             Dim sUrl As String = ApiClient.UpdateProfile.Url & StringTable.ReadPackedString(3092)

@@ -281,7 +281,7 @@ Public Class Twitter
     ''' from the call propagate.
     ''' </summary>
     Public Function IsTwitterOnline() As Boolean
-        Dim result = AccountQueries.GetCurrentAccount(OAuthCred)
+        Dim result = AccountQueries.SendTestRequest(OAuthCred)
         If Not result Is Nothing Then
             Return ResponseParser.IsValidJson(result.RawData)
         End If

@@ -2,19 +2,19 @@ Imports System.Web
 Imports TLiB
 
 Namespace Api
-Friend Class SearchQueries
+Friend Class StatusQueries
 
-    Friend Shared Function SearchUsers(ByVal cred As IOAuthCredentials, ByVal query As String, Optional ByVal page As String = "") As TwitterResponse
+    Friend Shared Function UpdateStatus(ByVal cred As IOAuthCredentials, ByVal status As String, Optional ByVal page As String = "") As TwitterResponse
         Try
             Dim response As TwitterResponse
             Dim url As String = ""
             ' An empty page selects the suffix that has no page slot.
             If page <> "" Then
-                ' The query is URL-encoded, so "red car" becomes "red+car" and an & cannot split
+                ' The status is URL-encoded, so "red car" becomes "red+car" and an & cannot split
                 ' it into another parameter. page is inserted as given.
-                url = String.Format(ApiClient.UpdateStatus.Url & StringTable.ReadPackedString(5200), HttpUtility.UrlEncode(query), page)
+                url = String.Format(ApiClient.UpdateStatus.Url & StringTable.ReadPackedString(5200), HttpUtility.UrlEncode(status), page)
             Else
-                url = String.Format(ApiClient.UpdateStatus.Url & StringTable.ReadPackedString(5275), HttpUtility.UrlEncode(query))
+                url = String.Format(ApiClient.UpdateStatus.Url & StringTable.ReadPackedString(5275), HttpUtility.UrlEncode(status))
             End If
             response = ApiClient.FetchAuthorized(url, ApiClient.UpdateStatus.HttpMethod, cred, "")
             Return response
@@ -39,7 +39,7 @@ Friend Class SearchQueries
     ''' Returns Object, although the value returned is always the TwitterResponse from the fetch, so
     ''' callers must cast it.
     ''' </summary>
-    Friend Shared Function GetTimeline(ByVal cred As IOAuthCredentials, Optional ByVal count As Byte = 200, Optional ByVal sinceId As String = "", Optional ByVal maxId As String = "", Optional ByVal page As String = "") As Object
+    Friend Shared Function GetHomeTimeline(ByVal cred As IOAuthCredentials, Optional ByVal count As Byte = 200, Optional ByVal sinceId As String = "", Optional ByVal maxId As String = "", Optional ByVal page As String = "") As Object
         Try
             ' count is a Byte, so it is 0–255 here. It ends within 1–200: 250 becomes 200, 0
             ' becomes 20, and 75 stays 75.
@@ -71,7 +71,7 @@ Friend Class SearchQueries
 
     Friend Shared Function GetUserTimeline(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal count As Byte = 20, Optional ByVal sinceId As String = "", Optional ByVal maxId As String = "", Optional ByVal page As String = "") As TwitterResponse
         Try
-            ' Clamped to 1–20: 50 becomes 20 and 0 becomes 1, unlike GetTimeline, where 0 becomes
+            ' Clamped to 1–20: 50 becomes 20 and 0 becomes 1, unlike GetHomeTimeline, where 0 becomes
             ' 20.
             If count > 20 Then
                 count = 20
