@@ -9,19 +9,19 @@ Namespace Api
 Friend Class LookupRequests
 
     'Start: GET Calls
-    Friend Shared Function BuildLookupResponse(ByVal OAuthCred As TLiB.IOAuthCredentials, ByVal search_calls As String, ByVal type As TLiB.LookupType) As TwitterResponse
+    Friend Shared Function BuildLookupResponse(ByVal OAuthCred As TLiB.IOAuthCredentials, ByVal values As String, ByVal type As TLiB.LookupType) As TwitterResponse
         Try
             Dim get_call = ""
             ' A LookupType other than the two listed leaves get_call empty, and it is still passed
             ' to FetchAuthorized.
             Select Case type
                 Case TLiB.LookupType.ScreenNames
-                    ' search_calls fills {0} of the packed format string. Screen-name lookups
+                    ' values fills {0} of the packed format string. Screen-name lookups
                     ' share suffix 5167 with ShowUser(screen_name). Id lookups share 5040 with
                     ' ShowUser(user_id).
-                    get_call = String.Format(ApiClient.UsersLookup.Url + StringTable.ReadPackedString(5167), search_calls)
+                    get_call = String.Format(ApiClient.UsersLookup.Url + StringTable.ReadPackedString(5167), values)
                 Case TLiB.LookupType.UserIds
-                    get_call = String.Format(ApiClient.UsersLookup.Url + StringTable.ReadPackedString(5040), search_calls)
+                    get_call = String.Format(ApiClient.UsersLookup.Url + StringTable.ReadPackedString(5040), values)
             End Select
 
             Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.UsersLookup.HttpMethod, OAuthCred, "")

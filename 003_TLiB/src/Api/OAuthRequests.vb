@@ -62,13 +62,13 @@ Friend Class OAuthRequests
         End Try
     End Function
 
-    Friend Shared Function SendUpdateProfileRequest(ByVal oCredentials As IOAuthCredentials, ByVal sParameter1 As String, ByVal sParameter2 As String, ByVal sParameter3 As String, ByVal sParameter4 As String) As TwitterResponse
+    Friend Shared Function SendUpdateProfileRequest(ByVal oCredentials As IOAuthCredentials, ByVal sName As String, ByVal sProfileUrl As String, ByVal sLocation As String, ByVal sDescription As String) As TwitterResponse
         Try
 
             Dim sUrl As String = ApiClient.UpdateProfile.Url & StringTable.ReadPackedString(3092)
-            ' Only parameters two to four are URL-encoded. sParameter1 goes into the URL as given,
+            ' Only parameters two to four are URL-encoded. sName goes into the URL as given,
             ' so it must already be URL-safe.
-            sUrl = String.Format(sUrl, sParameter1, HttpUtility.UrlEncode(sParameter2), HttpUtility.UrlEncode(sParameter3), HttpUtility.UrlEncode(sParameter4))
+            sUrl = String.Format(sUrl, sName, HttpUtility.UrlEncode(sProfileUrl), HttpUtility.UrlEncode(sLocation), HttpUtility.UrlEncode(sDescription))
             Return ApiClient.FetchAuthorized(sUrl, ApiClient.UpdateProfileData.HttpMethod, oCredentials, "")
         Catch ex As Exception
             Throw ex

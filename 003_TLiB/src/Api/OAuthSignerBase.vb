@@ -219,9 +219,9 @@ Namespace Api
         Dim Header As New StringBuilder()
         Header.Append(OAuthScheme).Append(StringTable.ReadPackedString(2002))
         For Each pair As KeyValuePair(Of String, String) In simpleOAuthValues
-          Dim top As String = UrlEscaper.EscapeString(pair.Key)
+          Dim key As String = UrlEscaper.EscapeString(pair.Key)
           Dim val As String = UrlEscaper.EscapeString(pair.Value)
-          Header.Append(top).Append("=""").Append(val).Append(StringTable.ReadPackedString(2010))
+          Header.Append(key).Append("=""").Append(val).Append(StringTable.ReadPackedString(2010))
         Next
         ' Drops the single character appended after the last pair. The dictionary always holds at
         ' least six entries, so the scheme prefix is never cut.
@@ -251,9 +251,9 @@ Namespace Api
       ''' Ordinal comparison puts uppercase before lowercase ("Z" before "a"). Pairs with equal
       ''' names order by value, so ("a","1") comes before ("a","2").
       ''' </summary>
-      Public Function Compare(ByVal OAuthCredential As KeyValuePair(Of String, String), ByVal Cred As KeyValuePair(Of String, String)) As Integer Implements IComparer(Of KeyValuePair(Of String, String)).Compare
-        Dim value As Integer = String.CompareOrdinal(OAuthCredential.Key, Cred.Key)
-        Return If(value = 0, String.CompareOrdinal(OAuthCredential.Value, Cred.Value), value)
+      Public Function Compare(ByVal x As KeyValuePair(Of String, String), ByVal y As KeyValuePair(Of String, String)) As Integer Implements IComparer(Of KeyValuePair(Of String, String)).Compare
+        Dim value As Integer = String.CompareOrdinal(x.Key, y.Key)
+        Return If(value = 0, String.CompareOrdinal(x.Value, y.Value), value)
       End Function
     End Class
 

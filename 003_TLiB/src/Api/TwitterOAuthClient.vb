@@ -412,7 +412,7 @@ Friend Class TwitterOAuthClient
     ''' <summary>
     ''' No managed or unmanaged state is held, so this only marks the instance as disposed.
     ''' </summary>
-    Protected Overridable Sub Dispose2(ByVal disposing As Boolean)
+    Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not disposedValue Then
             If disposing Then
                 ' dispose managed state (managed objects).
@@ -426,7 +426,7 @@ Friend Class TwitterOAuthClient
 
     ' This code added by Visual Basic to correctly implement the disposable pattern.
     Sub Dispose() Implements IDisposable.Dispose
-        Dispose2(True)
+        Dispose(True)
         GC.SuppressFinalize(Me)
     End Sub
 #End Region

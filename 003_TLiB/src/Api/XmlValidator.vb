@@ -5,13 +5,13 @@ Namespace Api
 
     Friend Class XmlValidator
 
-        Friend Shared Function IsValidXml(ByVal node As String) As Boolean
+        Friend Shared Function IsValidXml(ByVal xml As String) As Boolean
             Try
-                Dim x As XmlDocument = New XmlDocument()
+                Dim doc As XmlDocument = New XmlDocument()
                 ' External DTDs and entities are not fetched. Only XmlException gives False, and
                 ' other errors reach the caller.
-                x.XmlResolver = Nothing
-                x.LoadXml(node)
+                doc.XmlResolver = Nothing
+                doc.LoadXml(xml)
                 Return True
             Catch ex As XmlException
                 Return False

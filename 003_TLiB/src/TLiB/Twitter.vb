@@ -299,7 +299,7 @@ Public Class Twitter
         Dim InitialCollection As List(Of String) = New List(Of String)
 
         ' Comma-separated values for the request, e.g. {"a","b","c"} becomes "a,b,c".
-        Dim var As String = ""
+        Dim values As String = ""
         If list.Count > 0 Then
             If list.Count > 100 Then
                 LookupCount = 100
@@ -309,18 +309,18 @@ Public Class Twitter
 
             For i As Integer = 0 To LookupCount - 1
                 If list.Item(i) IsNot Nothing Then
-                    If var = "" Then
-                        var = list.Item(i)
+                    If values = "" Then
+                        values = list.Item(i)
                     Else
-                        var = var + "," + list.Item(i)
+                        values = values + "," + list.Item(i)
                     End If
                     InitialCollection.Add(list.Item(i))
                 End If
             Next
         End If
 
-        ' With an empty list, var stays "" and the request is still made.
-        Dim result = LookupRequests.BuildLookupResponse(OAuthCred, var, type)
+        ' With an empty list, values stays "" and the request is still made.
+        Dim result = LookupRequests.BuildLookupResponse(OAuthCred, values, type)
         Dim tlist As List(Of TwitterUser) = New List(Of TwitterUser)
         ' With no response, Result is an empty list, never Nothing.
         If Not result Is Nothing Then
@@ -343,7 +343,7 @@ Public Class Twitter
         Dim LookupCount As Integer = 0
         Dim InitialCollection As List(Of Long) = New List(Of Long)
 
-        Dim var As String = ""
+        Dim values As String = ""
         If list.Count > 0 Then
             If list.Count > 100 Then
                 LookupCount = 100
@@ -353,15 +353,15 @@ Public Class Twitter
 
             For i As Integer = 0 To LookupCount - 1
                 If i = 0 Then
-                    var = list.Item(i)
+                    values = list.Item(i)
                 Else
-                    var = var & "," & list.Item(i)
+                    values = values & "," & list.Item(i)
                 End If
                 InitialCollection.Add(list.Item(i))
             Next
         End If
 
-        Dim result = LookupRequests.BuildLookupResponse(OAuthCred, var, type)
+        Dim result = LookupRequests.BuildLookupResponse(OAuthCred, values, type)
         Dim tlist As List(Of TwitterUser) = New List(Of TwitterUser)
         If Not result Is Nothing Then
             tlist = ResponseParser.GetLookupData(result.RawData)
@@ -380,7 +380,7 @@ Public Class Twitter
         Dim LookupCount As Integer = 0
         Dim InitialCollection As List(Of String) = New List(Of String)
 
-        Dim var As String = ""
+        Dim values As String = ""
         If screen_names.Length > 0 Then
             If screen_names.Length > 100 Then
                 LookupCount = 100
@@ -390,17 +390,17 @@ Public Class Twitter
 
             For i As Integer = 0 To LookupCount - 1
                 If screen_names(i) IsNot Nothing Then
-                    If var = "" Then
-                        var = screen_names(i)
+                    If values = "" Then
+                        values = screen_names(i)
                     Else
-                        var = var + "," + screen_names(i)
+                        values = values + "," + screen_names(i)
                     End If
                     InitialCollection.Add(screen_names(i))
                 End If
             Next
         End If
 
-        Dim result = LookupRequests.BuildLookupResponse(OAuthCred, var, LookupType.ScreenNames)
+        Dim result = LookupRequests.BuildLookupResponse(OAuthCred, values, LookupType.ScreenNames)
         Dim tlist As List(Of TwitterUser) = New List(Of TwitterUser)
         If Not result Is Nothing Then
             tlist = ResponseParser.GetLookupData(result.RawData)
@@ -418,7 +418,7 @@ Public Class Twitter
         Dim LookupCount As Integer = 0
         Dim InitialCollection As List(Of Long) = New List(Of Long)
 
-        Dim var As String = ""
+        Dim values As String = ""
         If ids.Length > 0 Then
             If ids.Length > 100 Then
                 LookupCount = 100
@@ -427,22 +427,22 @@ Public Class Twitter
             End If
 
             For i As Integer = 0 To LookupCount - 1
-                ' Zero ids are skipped. The separator depends on var being empty, not on i, so a
+                ' Zero ids are skipped. The separator depends on values being empty, not on i, so a
                 ' skipped first id leaves no stray comma: {0, 5, 7} becomes "5,7" with
                 ' InitialCollection {5, 7}. Zeros still count toward the 100, so 100 zeros
                 ' followed by 5 sends nothing.
                 If ids(i) <> 0 Then
-                    If var.Trim = "" Then
-                        var = ids(i)
+                    If values.Trim = "" Then
+                        values = ids(i)
                     Else
-                        var = var & "," & ids(i)
+                        values = values & "," & ids(i)
                     End If
                     InitialCollection.Add(ids(i))
                 End If
             Next
         End If
 
-        Dim result = LookupRequests.BuildLookupResponse(OAuthCred, var, LookupType.UserIds)
+        Dim result = LookupRequests.BuildLookupResponse(OAuthCred, values, LookupType.UserIds)
         Dim tlist As List(Of TwitterUser) = New List(Of TwitterUser)
         If Not result Is Nothing Then
             tlist = ResponseParser.GetLookupData(result.RawData)

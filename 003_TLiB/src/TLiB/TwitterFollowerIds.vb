@@ -16,14 +16,14 @@ Public Class TwitterFollowerIds
     ''' convert to Long, or the whole parse throws and no partial object is returned.
     ''' </summary>
     Public Sub New(ByVal UserNode As XmlNode)
-        Dim tmp As XmlNode
-        For Each tmp In UserNode("ids")
-            If tmp.InnerText IsNot Nothing Then
-                Select Case tmp.InnerText.Trim
+        Dim idNode As XmlNode
+        For Each idNode In UserNode("ids")
+            If idNode.InnerText IsNot Nothing Then
+                Select Case idNode.InnerText.Trim
                     Case ""
                         'Skip
                     Case Else
-                        IDS.Add(CType(tmp.InnerText.Trim, Long))
+                        IDS.Add(CType(idNode.InnerText.Trim, Long))
                 End Select
             End If
         Next

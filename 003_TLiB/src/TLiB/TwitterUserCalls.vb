@@ -8,14 +8,14 @@ Namespace TLiB
 ''' by testing the result for Nothing.
 ''' </summary>
 Public Class TwitterUserCalls
-    Dim vc As IOAuthCredentials
+    Dim credentials As IOAuthCredentials
 
     ''' <summary>
     ''' The credentials are kept as given and used by every call on this instance. They are not
     ''' checked for Nothing here.
     ''' </summary>
     Public Sub New(ByVal oauth_cred As IOAuthCredentials)
-        vc = oauth_cred
+        credentials = oauth_cred
     End Sub
 
 #Region "Twitter User Calls"
@@ -23,7 +23,7 @@ Public Class TwitterUserCalls
     ''' 抜け漏れチェック
     ''' </summary>
     Public Function VerifyCredentials() As TwitterUser
-        Dim res As TwitterResponse = OAuthRequests.SendVerifyCredentialsRequest(vc)
+        Dim res As TwitterResponse = OAuthRequests.SendVerifyCredentialsRequest(credentials)
         Dim user As TwitterUser = New TwitterUser()
         ' Only a non-Nothing response is parsed; otherwise the blank TwitterUser created above is
         ' returned.
@@ -41,7 +41,7 @@ Public Class TwitterUserCalls
                                      ByVal ProfileLinkColor As System.Windows.Media.Color, _
                                      ByVal ProfileSidebarFillColor As System.Windows.Media.Color, _
                                      ByVal ProfileSidebarBorderColor As System.Windows.Media.Color) As TwitterUser
-        Dim res As TwitterResponse = OAuthRequests.SendProfileColorsRequest(vc, _
+        Dim res As TwitterResponse = OAuthRequests.SendProfileColorsRequest(credentials, _
                                           ProfileBackgroundColor, ProfileTextColor, _
                                           ProfileLinkColor, ProfileSidebarFillColor, _
                                           ProfileSidebarBorderColor)
@@ -67,7 +67,7 @@ Public Class TwitterUserCalls
                                   ByVal url As String, _
                                   ByVal location As String, _
                                   ByVal description As String) As TwitterUser
-        Dim res As TwitterResponse = OAuthRequests.SendUpdateProfileRequest(vc, _
+        Dim res As TwitterResponse = OAuthRequests.SendUpdateProfileRequest(credentials, _
                                     name, url, location, description)
         Dim user As TwitterUser = New TwitterUser()
         If res IsNot Nothing Then
@@ -81,7 +81,7 @@ Public Class TwitterUserCalls
     ''' </summary>
     ''' <param name="ScreenName">表示する対象の Twitter ID</param>
     Public Function Show(ByVal ScreenName As String) As TwitterUser
-        Dim res As TwitterResponse = LookupRequests.ShowUser(vc, ScreenName)
+        Dim res As TwitterResponse = LookupRequests.ShowUser(credentials, ScreenName)
         Dim user As TwitterUser = New TwitterUser()
         If res IsNot Nothing Then
             user = ResponseParser.ParseUser(res.RawData)
@@ -94,7 +94,7 @@ Public Class TwitterUserCalls
     ''' </summary>
     ''' <param name="UserId">表示する対象の user_id</param>
     Public Function Show(ByVal UserId As Long) As TwitterUser
-        Dim res As TwitterResponse = LookupRequests.ShowUser(vc, UserId)
+        Dim res As TwitterResponse = LookupRequests.ShowUser(credentials, UserId)
         Dim user As TwitterUser = New TwitterUser()
         If res IsNot Nothing Then
             user = ResponseParser.ParseUser(res.RawData)
@@ -108,7 +108,7 @@ Public Class TwitterUserCalls
     ''' ステータスを更新 (引数にテキストを与える)
     ''' </summary>
     Public Function Tweet(ByVal StatusText As String) As TwitterStatus
-        Dim res As TwitterResponse = StatusQueries.UpdateStatus(vc, StatusText, "")
+        Dim res As TwitterResponse = StatusQueries.UpdateStatus(credentials, StatusText, "")
         Dim stat As TwitterStatus = New TwitterStatus()
         If res IsNot Nothing Then
             stat = ResponseParser.ParseStatus(res.RawData)
@@ -134,7 +134,7 @@ Public Class TwitterUserCalls
         If count > 20 Then Throw New Exception(StringTable.ReadPackedString(1))
         ' Empty since_id, max_id and page strings are handed on unchanged, and this method does
         ' not validate them.
-        Dim res As TwitterResponse = StatusQueries.GetUserTimeline(vc, screen_name, count, since_id, max_id, page)
+        Dim res As TwitterResponse = StatusQueries.GetUserTimeline(credentials, screen_name, count, since_id, max_id, page)
         Dim statuses As New List(Of TwitterStatus)
         If res IsNot Nothing Then
             statuses = ResponseParser.ParseStatuses(res.RawData)
@@ -157,7 +157,7 @@ Public Class TwitterUserCalls
                                 Optional ByVal page As String = "") As IEnumerable(Of TwitterStatus)
         ' Same limit as the screen_name overload: 21 or more throws before sending.
         If count > 20 Then Throw New Exception(StringTable.ReadPackedString(1))
-        Dim res As TwitterResponse = StatusQueries.GetUserTimeline(vc, user_id, count, since_id, max_id, page)
+        Dim res As TwitterResponse = StatusQueries.GetUserTimeline(credentials, user_id, count, since_id, max_id, page)
         Dim statuses As New List(Of TwitterStatus)
         If res IsNot Nothing Then
             statuses = ResponseParser.ParseStatuses(res.RawData)
@@ -179,7 +179,7 @@ Public Class TwitterUserCalls
         ' The limit here is 200, not 20. Values 0 through 200 pass; 201 through 255 throw before
         ' sending.
         If count > 200 Then Throw New Exception(StringTable.ReadPackedString(66))
-        Dim res As TwitterResponse = CType(StatusQueries.GetHomeTimeline(vc, count, since_id, max_id, page), TwitterResponse)
+        Dim res As TwitterResponse = CType(StatusQueries.GetHomeTimeline(credentials, count, since_id, max_id, page), TwitterResponse)
         Dim statuses As New List(Of TwitterStatus)
         If res IsNot Nothing Then
             statuses = ResponseParser.ParseStatuses(res.RawData)
@@ -202,7 +202,7 @@ Public Class TwitterUserCalls
 
         Dim followingids As TwitterFollowingIds
         ' The cursor defaults to "-1" and is passed on as text; its value is not checked here.
-        Dim res As TwitterResponse = CursoredUserQueries.GetFriendIds(vc, screen_name, cursor)
+        Dim res As TwitterResponse = CursoredUserQueries.GetFriendIds(credentials, screen_name, cursor)
         followingids = New TwitterFollowingIds()
         If res IsNot Nothing Then
             followingids = CType(ResponseParser.ParseFollowingIds(res.RawData), TwitterFollowingIds)
@@ -221,7 +221,7 @@ Public Class TwitterUserCalls
         ' the second.
         If user_id = 0 Or user_id <= 0 Then Throw New Exception(StringTable.ReadPackedString(66))
         Dim followingids As TwitterFollowingIds
-        Dim res As TwitterResponse = CursoredUserQueries.GetFriendIds(vc, user_id, cursor)
+        Dim res As TwitterResponse = CursoredUserQueries.GetFriendIds(credentials, user_id, cursor)
         followingids = New TwitterFollowingIds()
         If res IsNot Nothing Then
             followingids = CType(ResponseParser.ParseFollowingIds(res.RawData), TwitterFollowingIds)
@@ -239,7 +239,7 @@ Public Class TwitterUserCalls
         If user_id = 0 Or user_id <= 0 Then Throw New Exception(StringTable.ReadPackedString(66))
         Dim followerids As TwitterFollowerIds
         ' To page, pass the NextCursor of the returned TwitterFollowerIds back in as cursor.
-        Dim res As TwitterResponse = CursoredUserQueries.GetFollowerIds(vc, user_id, cursor)
+        Dim res As TwitterResponse = CursoredUserQueries.GetFollowerIds(credentials, user_id, cursor)
         followerids = New TwitterFollowerIds()
         If res IsNot Nothing Then
             followerids = CType(ResponseParser.ParseFollowerIds(res.RawData), TwitterFollowerIds)
@@ -257,7 +257,7 @@ Public Class TwitterUserCalls
         ' request.
         If String.IsNullOrEmpty(screen_name.Trim) Then Throw New Exception(StringTable.ReadPackedString(66))
         Dim followerids As TwitterFollowerIds
-        Dim res As TwitterResponse = CursoredUserQueries.GetFollowerIds(vc, screen_name, cursor)
+        Dim res As TwitterResponse = CursoredUserQueries.GetFollowerIds(credentials, screen_name, cursor)
         followerids = New TwitterFollowerIds()
         If res IsNot Nothing Then
             followerids = CType(ResponseParser.ParseFollowerIds(res.RawData), TwitterFollowerIds)
@@ -277,7 +277,7 @@ Public Class TwitterUserCalls
                            Optional ByVal notification As Boolean = False, _
                            Optional ByVal include_entities As Boolean = False) As TwitterUser
         ' notification and include_entities default to False and are forwarded unchanged.
-        Dim res As TwitterResponse = CursoredUserQueries.CreateFriendship(vc, screen_name, notification, include_entities)
+        Dim res As TwitterResponse = CursoredUserQueries.CreateFriendship(credentials, screen_name, notification, include_entities)
         Dim user As TwitterUser = New TwitterUser()
         If res IsNot Nothing Then
             user = ResponseParser.ParseUser(res.RawData)
@@ -292,7 +292,7 @@ Public Class TwitterUserCalls
     Public Function Follow(ByVal user_id As Long, _
                            Optional ByVal notification As Boolean = False, _
                            Optional ByVal include_entities As Boolean = False) As TwitterUser
-        Dim res As TwitterResponse = CursoredUserQueries.CreateFriendship(vc, user_id, notification, include_entities)
+        Dim res As TwitterResponse = CursoredUserQueries.CreateFriendship(credentials, user_id, notification, include_entities)
         Dim user As TwitterUser = New TwitterUser()
         If res IsNot Nothing Then
             user = ResponseParser.ParseUser(res.RawData)
@@ -307,7 +307,7 @@ Public Class TwitterUserCalls
     Public Function UnFollow(ByVal user_id As Long, _
                              Optional ByVal notification As Boolean = False, _
                              Optional ByVal include_entities As Boolean = False) As TwitterUser
-        Dim res As TwitterResponse = CursoredUserQueries.DestroyFriendship(vc, user_id, include_entities)
+        Dim res As TwitterResponse = CursoredUserQueries.DestroyFriendship(credentials, user_id, include_entities)
         Dim user As TwitterUser = New TwitterUser()
         If res IsNot Nothing Then
             user = ResponseParser.ParseUser(res.RawData)
@@ -322,7 +322,7 @@ Public Class TwitterUserCalls
     Public Function UnFollow(ByVal screen_name As String, _
                              Optional ByVal notification As Boolean = False, _
                              Optional ByVal include_entities As Boolean = False) As TwitterUser
-        Dim res As TwitterResponse = CursoredUserQueries.DestroyFriendship(vc, screen_name, notification, include_entities)
+        Dim res As TwitterResponse = CursoredUserQueries.DestroyFriendship(credentials, screen_name, notification, include_entities)
         Dim user As TwitterUser = New TwitterUser()
         If res IsNot Nothing Then
             user = ResponseParser.ParseUser(res.RawData)
