@@ -8,10 +8,8 @@ Friend Class AccountQueries
     ''' </summary>
     Friend Shared Function SendTestRequest(ByVal cred As IOAuthCredentials) As TwitterResponse
         Try
-            Dim response As TwitterResponse
             Dim url As String = ApiClient.HelpTest.Url
-            response = ApiClient.Fetch(url)
-            Return response
+            Return ApiClient.Fetch(url)
         Catch ex As Exception
             Throw ex
         End Try

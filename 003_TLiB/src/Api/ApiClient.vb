@@ -94,7 +94,6 @@ Friend Class ApiClient
             End With
 
             Dim rateLimit As New TwitterRateLimit
-            Dim unusedText As String = String.Empty
 
             Using response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
 
@@ -155,8 +154,6 @@ Friend Class ApiClient
     ''' built from the given credentials.
     ''' </summary>
     Friend Shared Function FetchAuthorized(ByVal url As String, ByVal requestMethod As Method, ByVal credentials As IOAuthCredentials, Optional ByVal postData As String = "") As TwitterResponse
-        Dim unusedText As String = String.Empty
-
         Dim result As TwitterResponse = Nothing
         Dim client As New TwitterOAuthClient(credentials)
 

@@ -13,12 +13,10 @@ Friend Class CursoredUserQueries
     ''' </summary>
     Friend Shared Function GetFriendIds(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
-            Dim response As TwitterResponse
             ' The suffix takes the ID as {0} and the cursor as {1}. The cursor, "-1" by default,
             ' is inserted unchanged.
             Dim url As String = String.Format(ApiClient.FriendIds.Url & StringTable.ReadPackedString(4889), userId, cursor)
-            response = ApiClient.FetchAuthorized(url, ApiClient.FriendIds.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.FriendIds.HttpMethod, cred, "")
         Catch ex As Exception
             ' Any failure while building or fetching reaches the caller, and no response is
             ' returned.
@@ -28,10 +26,8 @@ Friend Class CursoredUserQueries
 
     Friend Shared Function GetFriendIds(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
-            Dim response As TwitterResponse
             Dim url As String = String.Format(ApiClient.FriendIds.Url & StringTable.ReadPackedString(4936), screenName, cursor)
-            response = ApiClient.FetchAuthorized(url, ApiClient.FriendIds.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.FriendIds.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -39,10 +35,8 @@ Friend Class CursoredUserQueries
 
     Friend Shared Function GetFollowerIds(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
-            Dim response As TwitterResponse
             Dim url As String = String.Format(ApiClient.FollowerIds.Url & StringTable.ReadPackedString(4889), userId, cursor)
-            response = ApiClient.FetchAuthorized(url, ApiClient.FollowerIds.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.FollowerIds.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -50,10 +44,8 @@ Friend Class CursoredUserQueries
 
     Friend Shared Function GetFollowerIds(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal cursor As String = "-1") As TwitterResponse
         Try
-            Dim response As TwitterResponse
             Dim url As String = String.Format(ApiClient.FollowerIds.Url & StringTable.ReadPackedString(4936), screenName, cursor)
-            response = ApiClient.FetchAuthorized(url, ApiClient.FollowerIds.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.FollowerIds.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -61,7 +53,6 @@ Friend Class CursoredUserQueries
 
     Friend Shared Function CreateFriendship(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal notification As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
         Try
-            Dim response As TwitterResponse
             Dim url As String
             ' notification picks between two suffixes that each take only the ID.
             If notification Then
@@ -74,8 +65,7 @@ Friend Class CursoredUserQueries
                 ' ends the address.
                 url = String.Format(url & StringTable.ReadPackedString(5065))
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.CreateFriendship.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.CreateFriendship.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -83,7 +73,6 @@ Friend Class CursoredUserQueries
 
     Friend Shared Function CreateFriendship(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal notification As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
         Try
-            Dim response As TwitterResponse
             Dim url As String
             If notification Then
                 url = String.Format(ApiClient.CreateFriendship.Url & StringTable.ReadPackedString(5110), screenName)
@@ -95,8 +84,7 @@ Friend Class CursoredUserQueries
                 ' in screenName, already inserted above, throws FormatException.
                 url = String.Format(url & StringTable.ReadPackedString(5065))
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.CreateFriendship.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.CreateFriendship.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -104,15 +92,13 @@ Friend Class CursoredUserQueries
 
     Friend Shared Function DestroyFriendship(ByVal cred As IOAuthCredentials, ByVal userId As Long, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
         Try
-            Dim response As TwitterResponse
             ' This uses the same suffix as CreateFriendship without notification. This overload
             ' has no notification option.
             Dim url As String = String.Format(ApiClient.DestroyFriendship.Url & StringTable.ReadPackedString(5040), userId)
             If includeEntities Then
                 url = String.Format(url & StringTable.ReadPackedString(5065))
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.DestroyFriendship.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.DestroyFriendship.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -120,7 +106,6 @@ Friend Class CursoredUserQueries
 
     Friend Shared Function DestroyFriendship(ByVal cred As IOAuthCredentials, ByVal screenName As String, Optional ByVal notification As Boolean = False, Optional ByVal includeEntities As Boolean = False) As TwitterResponse
         Try
-            Dim response As TwitterResponse
             Dim url As String
             If notification Then
                 url = String.Format(ApiClient.DestroyFriendship.Url & StringTable.ReadPackedString(5110), screenName)
@@ -130,8 +115,7 @@ Friend Class CursoredUserQueries
             If includeEntities Then
                 url = String.Format(url & StringTable.ReadPackedString(5065))
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.DestroyFriendship.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.DestroyFriendship.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try

@@ -24,8 +24,7 @@ Friend Class LookupRequests
                     get_call = String.Format(ApiClient.UsersLookup.Url + StringTable.ReadPackedString(5040), values)
             End Select
 
-            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.UsersLookup.HttpMethod, OAuthCred, "")
-            Return result
+            Return ApiClient.FetchAuthorized(get_call, ApiClient.UsersLookup.HttpMethod, OAuthCred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -34,8 +33,7 @@ Friend Class LookupRequests
     Friend Shared Function ShowUser(ByVal OAuthCred As TLiB.IOAuthCredentials, ByVal screen_name As String) As TwitterResponse
         Try
             Dim get_call = String.Format(ApiClient.UsersShow.Url + StringTable.ReadPackedString(5167), screen_name)
-            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.UsersShow.HttpMethod, OAuthCred, "")
-            Return result
+            Return ApiClient.FetchAuthorized(get_call, ApiClient.UsersShow.HttpMethod, OAuthCred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -44,8 +42,7 @@ Friend Class LookupRequests
     Friend Shared Function ShowUser(ByVal OAuthCred As TLiB.IOAuthCredentials, ByVal user_id As Long) As TwitterResponse
         Try
             Dim get_call = String.Format(ApiClient.UsersShow.Url + StringTable.ReadPackedString(5040), user_id)
-            Dim result As TwitterResponse = ApiClient.FetchAuthorized(get_call, ApiClient.UsersShow.HttpMethod, OAuthCred, "")
-            Return result
+            Return ApiClient.FetchAuthorized(get_call, ApiClient.UsersShow.HttpMethod, OAuthCred, "")
         Catch ex As Exception
             Throw ex
         End Try

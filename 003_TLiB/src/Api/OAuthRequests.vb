@@ -13,7 +13,6 @@ Friend Class OAuthRequests
     Friend Shared Function SendRequestTokenRequest(ByVal oCredentials As IOAuthCredentials) As TwitterResponse
         Try
 
-            Dim sUrl As String = ApiClient.RequestToken.Url
             ' No input data goes with a token request, so an empty string is passed.
             Return ApiClient.FetchAuthorized(ApiClient.RequestToken.Url, ApiClient.RequestToken.HttpMethod, oCredentials, "")
         Catch ex As Exception

@@ -6,7 +6,6 @@ Friend Class StatusQueries
 
     Friend Shared Function UpdateStatus(ByVal cred As IOAuthCredentials, ByVal status As String, Optional ByVal page As String = "") As TwitterResponse
         Try
-            Dim response As TwitterResponse
             Dim url As String = ""
             ' An empty page selects the suffix that has no page slot.
             If page <> "" Then
@@ -16,8 +15,7 @@ Friend Class StatusQueries
             Else
                 url = String.Format(ApiClient.UpdateStatus.Url & StringTable.ReadPackedString(5275), HttpUtility.UrlEncode(status))
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.UpdateStatus.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.UpdateStatus.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -25,11 +23,9 @@ Friend Class StatusQueries
 
     Friend Shared Function GetConfiguration(ByVal cred As IOAuthCredentials) As TwitterResponse
         Try
-            Dim response As TwitterResponse
             ' The configuration Url is used as is, with no query added.
             Dim url As String = ApiClient.HelpConfiguration.Url
-            response = ApiClient.FetchAuthorized(url, ApiClient.HelpConfiguration.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.HelpConfiguration.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -49,7 +45,6 @@ Friend Class StatusQueries
             If count <= 0 Then
                 count = 20
             End If
-            Dim response As TwitterResponse
             Dim url As String = String.Format(ApiClient.HomeTimeline.Url & StringTable.ReadPackedString(5298), count)
             ' sinceId, maxId and page are appended in that order, each only when non-empty. Each
             ' step re-parses the whole url as a format string, so it must hold no literal braces.
@@ -62,8 +57,7 @@ Friend Class StatusQueries
             If page <> "" Then
                 url = String.Format(url & StringTable.ReadPackedString(5369), page)
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.HomeTimeline.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.HomeTimeline.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -79,7 +73,6 @@ Friend Class StatusQueries
             If count <= 0 Then
                 count = 1
             End If
-            Dim response As TwitterResponse
             ' The suffix takes screenName as {0} and count as {1}. A brace in screenName makes any
             ' later append throw FormatException.
             Dim url As String = String.Format(ApiClient.UserTimeline.Url & StringTable.ReadPackedString(5388), screenName, count)
@@ -92,8 +85,7 @@ Friend Class StatusQueries
             If page <> "" Then
                 url = String.Format(url & StringTable.ReadPackedString(5369), page)
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.UserTimeline.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.UserTimeline.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try
@@ -107,7 +99,6 @@ Friend Class StatusQueries
             If count <= 0 Then
                 count = 1
             End If
-            Dim response As TwitterResponse
             Dim url As String = String.Format(ApiClient.UserTimeline.Url & StringTable.ReadPackedString(5441), userId, count)
             If sinceId <> "" Then
                 url = String.Format(url & StringTable.ReadPackedString(5319), sinceId)
@@ -118,8 +109,7 @@ Friend Class StatusQueries
             If page <> "" Then
                 url = String.Format(url & StringTable.ReadPackedString(5369), page)
             End If
-            response = ApiClient.FetchAuthorized(url, ApiClient.UserTimeline.HttpMethod, cred, "")
-            Return response
+            Return ApiClient.FetchAuthorized(url, ApiClient.UserTimeline.HttpMethod, cred, "")
         Catch ex As Exception
             Throw ex
         End Try

@@ -272,8 +272,6 @@ Friend Class TwitterOAuthClient
                                 ByVal sRequestUrl As String,
                                 Optional ByVal sInputData As String = "") As TwitterResponse
 
-        Dim oResponse As TwitterResponse = Nothing
-
         Dim oCallCredntials As OAuthCallCredentials = Me.CreateCallCredentials(sRequestUrl, oMethod)
 
         ' Signing must come before CreateWebRequest, because the request is built from the signed
@@ -286,9 +284,7 @@ Friend Class TwitterOAuthClient
         Dim oWebRequest As HttpWebRequest = OAuthSignerBase.CreateWebRequest(oCallCredntials)
 
         ' Make the call
-        oResponse = Me.ExecuteRequest(oWebRequest)
-
-        Return oResponse
+        Return Me.ExecuteRequest(oWebRequest)
 
     End Function
 

@@ -205,7 +205,7 @@ Public Class TwitterUserCalls
         Dim res As TwitterResponse = CursoredUserQueries.GetFriendIds(credentials, screen_name, cursor)
         followingids = New TwitterFollowingIds()
         If res IsNot Nothing Then
-            followingids = CType(ResponseParser.ParseFollowingIds(res.RawData), TwitterFollowingIds)
+            followingids = ResponseParser.ParseFollowingIds(res.RawData)
         End If
         Return followingids
     End Function
@@ -224,7 +224,7 @@ Public Class TwitterUserCalls
         Dim res As TwitterResponse = CursoredUserQueries.GetFriendIds(credentials, user_id, cursor)
         followingids = New TwitterFollowingIds()
         If res IsNot Nothing Then
-            followingids = CType(ResponseParser.ParseFollowingIds(res.RawData), TwitterFollowingIds)
+            followingids = ResponseParser.ParseFollowingIds(res.RawData)
         End If
         Return followingids
     End Function
@@ -242,7 +242,7 @@ Public Class TwitterUserCalls
         Dim res As TwitterResponse = CursoredUserQueries.GetFollowerIds(credentials, user_id, cursor)
         followerids = New TwitterFollowerIds()
         If res IsNot Nothing Then
-            followerids = CType(ResponseParser.ParseFollowerIds(res.RawData), TwitterFollowerIds)
+            followerids = ResponseParser.ParseFollowerIds(res.RawData)
         End If
         Return followerids
     End Function
@@ -260,7 +260,7 @@ Public Class TwitterUserCalls
         Dim res As TwitterResponse = CursoredUserQueries.GetFollowerIds(credentials, screen_name, cursor)
         followerids = New TwitterFollowerIds()
         If res IsNot Nothing Then
-            followerids = CType(ResponseParser.ParseFollowerIds(res.RawData), TwitterFollowerIds)
+            followerids = ResponseParser.ParseFollowerIds(res.RawData)
         End If
         Return followerids
     End Function
