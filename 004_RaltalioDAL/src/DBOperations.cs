@@ -127,7 +127,6 @@ namespace Raltalio.DAL
                 string sql_create_script = "";
                 Assembly script_assembly = Assembly.GetExecutingAssembly();
                 
-                string strResourceName = script_assembly.GetName().Name.ToString();
                 //get the data stream
                 Stream resource_stream;
 
