@@ -13,58 +13,39 @@ namespace Raltalio.View.Converters
         {
             if (value != null)
             {
-                DateTime propertyInfo = System.Convert.ToDateTime(value);
-                var dt2 = DateTime.Now;
-                DateTime dt1 = propertyInfo;
+                DateTime date = System.Convert.ToDateTime(value);
                 // Negative spans, meaning future times, fall into the seconds branch and produce a
                 // negative count.
-                TimeSpan rONumOfDays = dt2.Subtract(dt1);
-
-                if (rONumOfDays.TotalSeconds < 60)
+                if (DateTime.Now.Subtract(date).TotalSeconds < 60)
                 {
-                    var dt2a = DateTime.Now;
-                    DateTime dt1a = propertyInfo;
-                    TimeSpan rONumOfDaysa = dt2a.Subtract(dt1a);
-                    return Math.Round(rONumOfDaysa.TotalSeconds) + " secconds ago";
+                    return Math.Round(DateTime.Now.Subtract(date).TotalSeconds) + " secconds ago";
                 }
-                else if (((DateTime.Now.Subtract(propertyInfo)).TotalMinutes) == 1)
+                else if (((DateTime.Now.Subtract(date)).TotalMinutes) == 1)
                 {
-                    var dt2b = DateTime.Now;
-                    DateTime dt1b = propertyInfo;
-                    TimeSpan rONumOfDaysb = dt2b.Subtract(dt1b);
-                    return Math.Round(rONumOfDaysb.TotalMinutes) + " minute ago";
+                    return Math.Round(DateTime.Now.Subtract(date).TotalMinutes) + " minute ago";
                 }
-                else if ((DateTime.Now.Subtract(propertyInfo).TotalMinutes) > 1 & ((((DateTime.Now.Subtract(propertyInfo)).TotalMinutes)) < 60))
+                else if ((DateTime.Now.Subtract(date).TotalMinutes) > 1 & ((((DateTime.Now.Subtract(date)).TotalMinutes)) < 60))
                 {
-                    var dt2c = DateTime.Now;
-                    DateTime dt1c = propertyInfo;
-                    TimeSpan rONumOfDaysc = dt2c.Subtract(dt1c);
-                    return Math.Round(rONumOfDaysc.TotalMinutes) + " minutes ago";
+                    return Math.Round(DateTime.Now.Subtract(date).TotalMinutes) + " minutes ago";
                 }
-                else if (((DateTime.Now.Subtract(propertyInfo)).TotalHours) == 1)
+                else if (((DateTime.Now.Subtract(date)).TotalHours) == 1)
                 {
-                    var dt2d = DateTime.Now;
-                    DateTime dt1d = propertyInfo;
-                    TimeSpan rONumOfDaysd = dt2d.Subtract(dt1d);
-                    return Math.Round(rONumOfDaysd.TotalHours) + " hour ago";
+                    return Math.Round(DateTime.Now.Subtract(date).TotalHours) + " hour ago";
                 }
-                else if ((DateTime.Now.Subtract(propertyInfo).TotalHours) > 1 & ((((DateTime.Now.Subtract(propertyInfo)).TotalHours)) < 24))
+                else if ((DateTime.Now.Subtract(date).TotalHours) > 1 & ((((DateTime.Now.Subtract(date)).TotalHours)) < 24))
                 {
-                    var dt2e = DateTime.Now;
-                    DateTime dt1e = propertyInfo;
-                    TimeSpan rONumOfDayse = dt2e.Subtract(dt1e);
-                    return Math.Round(rONumOfDayse.TotalHours) + " hours ago";
+                    return Math.Round(DateTime.Now.Subtract(date).TotalHours) + " hours ago";
                 }
-                else if ((DateTime.Now.Subtract(propertyInfo).TotalHours) > 24)
+                else if ((DateTime.Now.Subtract(date).TotalHours) > 24)
                 {
                     // The year is left out for dates within the current year.
-                    if (DateTime.Now.Year == propertyInfo.Year)
-                        return propertyInfo.ToString("hh:mm tt MMM d");
+                    if (DateTime.Now.Year == date.Year)
+                        return date.ToString("hh:mm tt MMM d");
                     else
-                        return propertyInfo.ToString("hh:mm tt MMM d yyyy");
+                        return date.ToString("hh:mm tt MMM d yyyy");
                 }
                 else
-                    return propertyInfo.ToString("hh:mm tt MMM d yyyy");
+                    return date.ToString("hh:mm tt MMM d yyyy");
             }
             else
                 return "";
