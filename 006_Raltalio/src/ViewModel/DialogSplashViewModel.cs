@@ -176,7 +176,7 @@ namespace Raltalio.ViewModel
             {
                 Stream resStream = null;
                 bool noSizeCounter = false;
-                byte[] b1 = new byte[1000];
+                byte[] buffer = new byte[1000];
                 int n = 0;
                 try
                 {
@@ -207,9 +207,9 @@ namespace Raltalio.ViewModel
 
                     do
                     {
-                        n = resStream.Read(b1, 0, 1000);
+                        n = resStream.Read(buffer, 0, 1000);
 
-                        ms.Write(b1, 0, n);
+                        ms.Write(buffer, 0, n);
 
                         //Progress bar
                         if (noSizeCounter)
