@@ -32,8 +32,8 @@ namespace Raltalio.View
                 string[] commandLineArgs = Environment.GetCommandLineArgs();
                 foreach (string arg in commandLineArgs)
                 {
-                    string[] s = arg.Split(':');
-                    if (s.Count() == 2 && s[0].ToLower().Trim() == "updated" && s[1].ToLower().Trim() == "1")
+                    string[] parts = arg.Split(':');
+                    if (parts.Count() == 2 && parts[0].ToLower().Trim() == "updated" && parts[1].ToLower().Trim() == "1")
                     {
                         string path = System.IO.Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath) + "\\";
                         // The underscore-prefixed updater is the pending copy; the model call is
