@@ -3,7 +3,6 @@ using System.Windows;
 using Raltalio.Common.Vars;
 using Raltalio.ViewModel;
 using System.Windows.Controls;
-using System.Windows;
 
 namespace Raltalio.ViewModel
 {

@@ -7,7 +7,6 @@ using Raltalio.Model;
 using Raltalio.ViewModel;
 using Raltalio.DAL;
 using System.Windows.Controls;
-using System.Windows;
 
 namespace Raltalio.ViewModel
 {
