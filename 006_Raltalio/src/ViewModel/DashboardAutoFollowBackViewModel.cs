@@ -1876,18 +1876,17 @@ namespace Raltalio.ViewModel
 
         private IQueryable<Raltalio.DAL.master_users_ff> GetFollowBackAllQuery()
         {
-            IQueryable<Raltalio.DAL.master_users_ff> s1 = _usere.master_users_ff.Include("master_twitters")
+            return _usere.master_users_ff.Include("master_twitters")
                                                 .Where(u => u.master_users.tid_auth_user == _authTid
                                                 && u.is_user_following == true
                                                 && u.is_auth_user_following == false
                                                 && u.is_protected_pending == false
                                                 && u.master_twitters.tid != 0);
-            return s1;
         }
 
         private IQueryable<Raltalio.DAL.master_users_ff> GetFollowBackBotQuery()
         {
-            IQueryable<Raltalio.DAL.master_users_ff> s1 = _usere.master_users_ff.Include("master_twitters")
+            return _usere.master_users_ff.Include("master_twitters")
                                                 .Where(u => u.master_users.tid_auth_user == _authTid
                                                                 && u.is_user_following == true
                                                                 && u.is_auth_user_following == false
@@ -1896,59 +1895,53 @@ namespace Raltalio.ViewModel
                                                                 && (u.master_twitters.profile_image_url.Contains("/default_profile_")
                                                                         || u.master_twitters.status_count < 10)
                                                                 && u.master_twitters.screen_name.Trim() != "");
-            return s1;
         }
 
         private IQueryable<Raltalio.DAL.master_users_ff> GetFollowBackExcludedQuery()
         {
-            IQueryable<Raltalio.DAL.master_users_ff> s1 = _usere.master_users_ff.Include("master_twitters")
+            return _usere.master_users_ff.Include("master_twitters")
                                                 .Where(u => u.master_users.tid_auth_user == _authTid
                                                 && u.is_user_following == true
                                                 && u.is_auth_user_following == false
                                                 && u.is_exclude_follow == true
                                                 && u.is_block_follow == false
                                                 && u.master_twitters.screen_name.Trim() != "");
-            return s1;
         }
 
         private IQueryable<Raltalio.DAL.master_users_ff> GetFollowBackBlockedQuery()
         {
-            IQueryable<Raltalio.DAL.master_users_ff> s1 = _usere.master_users_ff.Include("master_twitters")
+            return _usere.master_users_ff.Include("master_twitters")
                                                 .Where(u => u.master_users.tid_auth_user == _authTid
                                                 && u.is_user_following == true
                                                 && u.is_auth_user_following == false
                                                 && u.is_exclude_follow == false
                                                 && u.is_block_follow == true
                                                 && u.master_twitters.screen_name.Trim() != "");
-            return s1;
         }
 
         private IQueryable<Raltalio.DAL.master_users_ff> GetTotalFollowBackCountQuery()
         {
-            IQueryable<Raltalio.DAL.master_users_ff> s1 = _usere.master_users_ff.Where(u => u.master_users.tid_auth_user == _authTid
+            return _usere.master_users_ff.Where(u => u.master_users.tid_auth_user == _authTid
                                                 && u.is_user_following == true
                                                 && u.is_auth_user_following == false
                                                 && u.is_exclude_follow == false
                                                 && u.is_block_follow == false
                                                 && u.is_protected_pending == false);
-            return s1;
         }
 
         private IQueryable<Raltalio.DAL.master_users_ff> GetTotalCountQuery()
         {
-            IQueryable<Raltalio.DAL.master_users_ff> s1 = _usere.master_users_ff.Where(u => u.master_users.tid_auth_user == _authTid
+            return _usere.master_users_ff.Where(u => u.master_users.tid_auth_user == _authTid
                                                 && u.is_user_following == true
                                                 && u.is_auth_user_following == false
                                                 && u.is_protected_pending == false);
-            return s1;
         }
 
         private IEnumerable<Raltalio.DAL.master_users_ff> GetCheckedAllUsersQuery()
         {
             // Runs in memory over the whole loaded collection, so it also returns checked rows
             // that the current filter hides.
-            IEnumerable<Raltalio.DAL.master_users_ff> s1 = AFBListCol.Where(u => u.is_checked == true);
-            return s1;
+            return AFBListCol.Where(u => u.is_checked == true);
         }
 
         private void ResetCheckedUsers()
@@ -2001,26 +1994,24 @@ namespace Raltalio.ViewModel
         // This query with screen name include for performance
         private IQueryable<Raltalio.DAL.master_users_ff> GetCheckedExcludedUsersQuery()
         {
-            IQueryable<Raltalio.DAL.master_users_ff> s1 = _usere.master_users_ff.Include("master_twitters")
+            return _usere.master_users_ff.Include("master_twitters")
                                                 .Where(u => u.master_users.tid_auth_user == _authTid
                                                 && u.is_user_following == true
                                                 && u.is_auth_user_following == false
                                                 && u.is_checked == true
                                                 && u.is_exclude_follow == true
                                                 && u.master_twitters.screen_name.Trim() != "");
-            return s1;
         }
 
         private IQueryable<Raltalio.DAL.master_users_ff> GetCheckedBlockedUsersQuery()
         {
-            IQueryable<Raltalio.DAL.master_users_ff> s1 = _usere.master_users_ff.Include("master_twitters")
+            return _usere.master_users_ff.Include("master_twitters")
                                                 .Where(u => u.master_users.tid_auth_user == _authTid
                                                 && u.is_user_following == true
                                                 && u.is_auth_user_following == false
                                                 && u.is_checked == true
                                                 && u.is_block_follow == true
                                                 && u.master_twitters.screen_name.Trim() != "");
-            return s1;
         }
 
         #endregion
