@@ -349,8 +349,8 @@ namespace Raltalio.ViewModel
                 {
                     if (((ListCollectionView)FollowBackList.View).Count <= 0)
                     {
-                        var userState = string.Format("Please wait{0}loading twitters...", System.Environment.NewLine);
-                        ShowBusy(EnumNavigateLoading.General, null, userState);
+                        var loadingText = string.Format("Please wait{0}loading twitters...", System.Environment.NewLine);
+                        ShowBusy(EnumNavigateLoading.General, null, loadingText);
                     }
 
                     DoLookup();
@@ -1571,12 +1571,11 @@ namespace Raltalio.ViewModel
         {
             try
             {
-                RoutedEventArgs ex = o as RoutedEventArgs;
+                RoutedEventArgs args = o as RoutedEventArgs;
                 // The command parameter must be the Loaded event args of the list box. The cast
                 // fails for any other source.
-                FrameworkElement fv = (FrameworkElement)ex.OriginalSource;
-                ListBox LBFollowsView = (ListBox)fv;
-                AFBListBox = LBFollowsView;
+                FrameworkElement element = (FrameworkElement)args.OriginalSource;
+                AFBListBox = (ListBox)element;
 
                 if (AFBListBox.Items.Count > 0)
                 {
@@ -1584,7 +1583,7 @@ namespace Raltalio.ViewModel
                     this.Dispatcher.BeginInvoke(DispatcherPriority.SystemIdle, new deleSetFocus(SetSelectedItemFocus));
                 }
 
-                AFBScrollViewer = FindChildOfType<ScrollViewer>(fv);
+                AFBScrollViewer = FindChildOfType<ScrollViewer>(element);
 
                 if (AFBScrollViewer == null)
                 {
