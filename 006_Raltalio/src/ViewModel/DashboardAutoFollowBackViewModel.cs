@@ -693,7 +693,7 @@ namespace Raltalio.ViewModel
                         biImg.StreamSource = new System.IO.MemoryStream(memoryStream.ToArray());
                         biImg.EndInit();
                         //fill property of used ViewModel   
-                        ProfileImage = biImg as System.Windows.Media.ImageSource;
+                        ProfileImage = biImg;
                     }
                     catch (Exception ex)
                     {

@@ -933,7 +933,7 @@ namespace Raltalio.ViewModel
                     // shows "Following... @bob" and "3/10". An empty name drops the "@" part.
                     if (UserState != null && UserState.Count() > 0)
                     {
-                        object[] state = (object[])UserState;
+                        object[] state = UserState;
                         string loading_text = "Following... " + (state[0].ToString() == "" ? "" : "@" + state[0].ToString());
                         this.LoadingAFBLine01 = loading_text;
                         this.LoadingAFBLine02 = ((int)state[1]).ToString() + "/" + ((int)state[2]).ToString();

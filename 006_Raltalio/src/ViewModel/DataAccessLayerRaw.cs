@@ -1381,7 +1381,7 @@ namespace Raltalio.ViewModel
             {
                 string param_name = "@excluded_id" + parameters.Count;
                 query += " AND tid<>" + param_name;
-                parameters.Add(new SQLiteParameter(param_name, (object)excluded_id));
+                parameters.Add(new SQLiteParameter(param_name, excluded_id));
             }
             SQLiteCommand sqlQuery = new SQLiteCommand(query, sqlConn);
             foreach (SQLiteParameter parameter in parameters)
