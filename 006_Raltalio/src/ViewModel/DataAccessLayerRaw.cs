@@ -1176,8 +1176,8 @@ namespace Raltalio.ViewModel
         private static SQLiteCommand CommandMasterUsersFFDeleteSuspended(SQLiteConnection sqlConn)
         {
             string query = null;
-            string tmptable = "master_users_ff";
-            query = "DELETE from " + tmptable + " where tid_auth_user=@tid_auth_user AND tid_user=@tid_user";
+            string table = "master_users_ff";
+            query = "DELETE from " + table + " where tid_auth_user=@tid_auth_user AND tid_user=@tid_user";
             SQLiteCommand sqlQuery = new SQLiteCommand(query, sqlConn);
 
             sqlQuery.Parameters.Add(new SQLiteParameter("@tid_auth_user"));
@@ -1188,8 +1188,8 @@ namespace Raltalio.ViewModel
         private static SQLiteCommand CommandMasterUsersFFMarkWUM(SQLiteConnection sqlConn)
         {
             string query = null;
-            string tmptable = "master_users_ff";
-            query = "UPDATE " + tmptable + " SET is_wum=@is_wum, is_user_following=@is_user_following, user_unfollowing_date=@user_unfollowing_date where tid_auth_user=@tid_auth_user AND tid_user=@tid_user";
+            string table = "master_users_ff";
+            query = "UPDATE " + table + " SET is_wum=@is_wum, is_user_following=@is_user_following, user_unfollowing_date=@user_unfollowing_date where tid_auth_user=@tid_auth_user AND tid_user=@tid_user";
             SQLiteCommand sqlQuery = new SQLiteCommand(query, sqlConn);
 
             sqlQuery.Parameters.Add(new SQLiteParameter("@is_wum"));
@@ -1203,8 +1203,8 @@ namespace Raltalio.ViewModel
         private static SQLiteCommand CommandMasterUsersFFMarkIUW(SQLiteConnection sqlConn)
         {
             string query = null;
-            string tmptable = "master_users_ff";
-            query = "UPDATE " + tmptable + " SET is_auth_user_following=@is_auth_user_following, auth_user_unfollowing_date=@auth_user_unfollowing_date where tid_auth_user=@tid_auth_user AND tid_user=@tid_user";
+            string table = "master_users_ff";
+            query = "UPDATE " + table + " SET is_auth_user_following=@is_auth_user_following, auth_user_unfollowing_date=@auth_user_unfollowing_date where tid_auth_user=@tid_auth_user AND tid_user=@tid_user";
             SQLiteCommand sqlQuery = new SQLiteCommand(query, sqlConn);
 
             sqlQuery.Parameters.Add(new SQLiteParameter("@is_auth_user_following"));
@@ -1217,8 +1217,8 @@ namespace Raltalio.ViewModel
         private static SQLiteCommand CommandMasterUsersFFMarkWFM(SQLiteConnection sqlConn)
         {
             string query = null;
-            string tmptable = "master_users_ff";
-            query = "UPDATE " + tmptable + " SET is_user_following=@is_user_following, user_following_date=@user_following_date where tid_auth_user=@tid_auth_user AND tid_user=@tid_user";
+            string table = "master_users_ff";
+            query = "UPDATE " + table + " SET is_user_following=@is_user_following, user_following_date=@user_following_date where tid_auth_user=@tid_auth_user AND tid_user=@tid_user";
             SQLiteCommand sqlQuery = new SQLiteCommand(query, sqlConn);
 
             sqlQuery.Parameters.Add(new SQLiteParameter("@is_user_following"));
@@ -1230,8 +1230,8 @@ namespace Raltalio.ViewModel
         private static SQLiteCommand CommandMasterUsersFFMarkIFW(SQLiteConnection sqlConn)
         {
             string query = null;
-            string tmptable = "master_users_ff";
-            query = "UPDATE " + tmptable + " SET is_auth_user_following=@is_auth_user_following, auth_user_following_date=@auth_user_following_date where tid_auth_user=@tid_auth_user AND tid_user=@tid_user";
+            string table = "master_users_ff";
+            query = "UPDATE " + table + " SET is_auth_user_following=@is_auth_user_following, auth_user_following_date=@auth_user_following_date where tid_auth_user=@tid_auth_user AND tid_user=@tid_user";
             SQLiteCommand sqlQuery = new SQLiteCommand(query, sqlConn);
 
             sqlQuery.Parameters.Add(new SQLiteParameter("@is_auth_user_following"));
