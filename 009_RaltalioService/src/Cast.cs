@@ -391,7 +391,7 @@ namespace RaltalioService
     /// </summary>
     public static TLiB.TwitterException CastToTwitterErrorException(DataContracts.RaltalioException ex)
     {
-        TLiB.TwitterException exception = new TLiB.TwitterException(ex.InnerException, (TLiB.TwitterException.TwitterErrorHash)null);
+        TLiB.TwitterException exception = new TLiB.TwitterException(ex.InnerException, null);
         exception.AuthType = ex.AuthType;
         exception.Hash = CastToTwitterErrorHash(ex.Hash);
         exception.HelpLink = ex.HelpLink;
