@@ -17,7 +17,7 @@ namespace RaltalioService
     /// </summary>
     public static TLiB.OAuthCredentials CastToOAuthCredentials(DataContracts.OAuthCredentials oauth_cred)
     {
-      TLiB.OAuthCredentials wcred =
+      return
           new TLiB.OAuthCredentials()
           {
               ConsumerKey = oauth_cred.ConsumerKey,
@@ -30,7 +30,6 @@ namespace RaltalioService
               tUserId = oauth_cred.tUserId == null ? 0 : oauth_cred.tUserId,
               tUserScreenName = oauth_cred.tUserScreenName
           };
-      return wcred;
     }
 
     /// <summary>
@@ -39,7 +38,7 @@ namespace RaltalioService
     /// </summary>
     public static DataContracts.OAuthCredentials CastToOAuthCredentials(TLiB.OAuthCredentials oauth_cred)
     {
-        DataContracts.OAuthCredentials swcred =
+        return
             new DataContracts.OAuthCredentials()
             {
                 ConsumerKey = oauth_cred.ConsumerKey,
@@ -52,7 +51,6 @@ namespace RaltalioService
                 tUserId = oauth_cred.tUserId == null ? 0 : oauth_cred.tUserId,
                 tUserScreenName = oauth_cred.tUserScreenName
             };
-        return swcred;
     }
 
     /// <summary>
