@@ -33,8 +33,8 @@ namespace Raltalio.ErrorReporter
                     text += Environment.NewLine;
                 }
                 text += Environment.NewLine;
-                text += "--- " + Common.Vars.ApplicationLevel.PlaceHolderReporterUser +" " + screen_name + " USER ID" + user_id + " ---" + ""+Environment.NewLine;
-                text += "APPLICATION ERROR" + "";
+                text += "--- " + Common.Vars.ApplicationLevel.PlaceHolderReporterUser +" " + screen_name + " USER ID" + user_id + " ---" + Environment.NewLine;
+                text += "APPLICATION ERROR";
                 // With a null exception the report stops after "APPLICATION ERROR" and has no
                 // "ERROR LOGGED" trailer.
                 if (ex != null)
